@@ -81,11 +81,9 @@ namespace SCREEN2VIDEOLib {
         }
         
         /// <summary>
-        /// Runs the finalizer's cleanup now, then suppresses finalization so the same cleanup does
-        /// not run a second time on the finalizer thread.
+        /// No finalizer is declared and no sink is advised here, so only finalization is suppressed.
         /// </summary>
         public void Dispose() {
-                Finalize();
                 System.GC.SuppressFinalize(this);
         }
         #endregion
@@ -97,7 +95,7 @@ namespace SCREEN2VIDEOLib {
     /// so members are reached only through the interfaces listed.
     /// </summary>
     [ComImport, System.Runtime.InteropServices.TypeLibTypeAttribute(((System.Int16)(2))), System.Runtime.InteropServices.ClassInterfaceAttribute(ClassInterfaceType.None), System.Runtime.InteropServices.GuidAttribute("5C95974D-387C-4953-A74D-AC433BE80669")]
-    public class AudioCompressorsClass : IAudioCompressors, AudioCompressors {
+    public partial class AudioCompressorsClass : IAudioCompressors, AudioCompressors {
 
         /// <summary>
         /// DispIds 2 and 3 must match IAudioCompressors. Calls are bound by DispId through
@@ -271,7 +269,7 @@ namespace SCREEN2VIDEOLib {
     /// Same flags as the other creatable classes: FCanCreate, and no generated class interface.
     /// </summary>
     [ComImport, System.Runtime.InteropServices.TypeLibTypeAttribute(((System.Int16)(2))), System.Runtime.InteropServices.ClassInterfaceAttribute(ClassInterfaceType.None), System.Runtime.InteropServices.GuidAttribute("5A91308C-0AD5-48B2-8B8E-8E37911E0EA7")]
-    public class VideoCompressorsClass : IVideoCompressors, VideoCompressors {
+    public partial class VideoCompressorsClass : IVideoCompressors, VideoCompressors {
 
         /// <summary>
         /// DispIds 2, 3 and 4 must stay the same as in IVideoCompressors.

@@ -625,7 +625,7 @@ Public Class FFMPEG
 
             Dim startInfoPass1 As New ProcessStartInfo
             startInfoPass1.FileName = thumbpath & "ffmpeg.exe"
-            startInfoPass1.Arguments = "-y -i " & Chr(34) & videofile & Chr(34) & " -ss " & newsize & " -vframes 1 -s " & newFramSize & " -an " & thumbnail
+            startInfoPass1.Arguments = "-y -i " & Chr(34) & videofile & Chr(34) & " -ss " & newsize & " -vframes 1 -s " & newFramSize & " -an " & Chr(34) & thumbnail & Chr(34)
             startInfoPass1.UseShellExecute = False
             startInfoPass1.CreateNoWindow = True
             startInfoPass1.WindowStyle = ProcessWindowStyle.Hidden
@@ -639,7 +639,7 @@ Public Class FFMPEG
             thumbnail = mySettings.GetConfigPath & "bigthumb.jpg"
             newFramSize = GetWidth(videowidth / framesizesplit) & "x480"
             startInfoPass1.FileName = thumbpath & "ffmpeg.exe"
-            startInfoPass1.Arguments = "-y -i " & Chr(34) & videofile & Chr(34) & " -ss " & newsize & " -vframes 1 -s " & newFramSize & " -an " & thumbnail
+            startInfoPass1.Arguments = "-y -i " & Chr(34) & videofile & Chr(34) & " -ss " & newsize & " -vframes 1 -s " & newFramSize & " -an " & Chr(34) & thumbnail & Chr(34)
             startInfoPass1.UseShellExecute = False
             startInfoPass1.CreateNoWindow = True
             startInfoPass1.WindowStyle = ProcessWindowStyle.Hidden

@@ -97,11 +97,11 @@ Partial Public Class Landalia2
             File.Delete(path & "PopupLogs")
             ' Options and Config are only created when missing, so saved settings survive a
             ' restart. The files removed above are cleared on every start.
-            If File.Exists(path & "Options") = False Then
+            If File.Exists(path & "options") = False Then
                 Dim xOptions As New Chilkat.Xml
                 xOptions.Tag = "OptionsList"
                 xOptions.Encoding = "iso-8859-1"
-                xOptions.SaveXml(path & "Options")
+                xOptions.SaveXml(path & "options")
             End If
             If File.Exists(path & "Config") = False Then
                 Dim xConfig As New Chilkat.Xml

@@ -43,7 +43,7 @@ Partial Public Class Landalia2
             processinfo.FileName = appath & "ffmpeg.exe"
             ' -y overwrites the output, -ss seeks to the frame time, -vframes 1 writes a single
             ' image, and -an drops audio.
-            processinfo.Arguments = "-y -i """ & filepath & """ -ss " & newThumbNailTime & " -vframes 1 -an " & thumbnailfileName
+            processinfo.Arguments = "-y -i """ & filepath & """ -ss " & newThumbNailTime & " -vframes 1 -an """ & thumbnailfileName & """"
             processinfo.UseShellExecute = False
             processinfo.CreateNoWindow = True
             processinfo.WindowStyle = ProcessWindowStyle.Hidden

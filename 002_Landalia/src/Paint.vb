@@ -16,7 +16,6 @@ Public Class Paint
             ' Height - 1 is the last visible row; a line at Height would fall outside.
             e.Graphics.DrawLine(p3, New Point(0, e.ClipRectangle.Height - 1), New Point(e.ClipRectangle.Width, e.ClipRectangle.Height - 1))
 
-            g.Dispose()
         Catch : End Try
     End Sub
 End Class

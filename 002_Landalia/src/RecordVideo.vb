@@ -220,6 +220,31 @@ Public Class RecordVideo
     End Sub
 #End Region
 
+#Region "Find Video capture Device"
+
+    ''' <summary>
+    ''' Returns the chosen video device (videoDeviceName) as a filter.
+    ''' </summary>
+    Public Function FindVideoCaptureDevice() As DirectShowLib.IBaseFilter
+        Return M1_FindCaptureDevice(videoDeviceName)
+    End Function
+
+    ''' <summary>
+    ''' Returns the video input device with this name as a filter, or Nothing when there is none.
+    ''' </summary>
+    Public Function M1_FindCaptureDevice(ByVal deviceName As String) As DirectShowLib.IBaseFilter
+        Dim filter As Object = Nothing
+        For Each device As DsDevice In DsDevice.GetDevicesOfCat(FilterCategory.VideoInputDevice)
+            If device.Name = deviceName Then
+                Dim iid As Guid = GetType(IBaseFilter).GUID
+                device.Mon.BindToObject(Nothing, Nothing, iid, filter)
+                Exit For
+            End If
+        Next
+        Return filter
+    End Function
+#End Region
+
 #Region "Find Audio capture Device"
 
     ''' <summary>
@@ -242,7 +267,7 @@ Public Class RecordVideo
         Debug.WriteLine("Create an enumerator for the audio capture devices : " & DsError.GetErrorText(hr))
         DsError.ThrowExceptionForHR(hr)
 
-        Marshal.ReleaseComObject(sysDevEnum)
+        If Marshal.IsComObject(sysDevEnum) Then Marshal.ReleaseComObject(sysDevEnum)
         If devices Is Nothing Then
             MessageBox.Show("No Audio capture device was detected." & vbCrLf & "This feature requires a audio capture device such as a Mic" & vbCrLf & "to be installed and working properly", "Audio device not found", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return Nothing
@@ -257,11 +282,11 @@ Public Class RecordVideo
 
             _ms(0).BindToObject(Nothing, Nothing, iid, filter)
 
-            Marshal.ReleaseComObject(_ms(0))
+            If Marshal.IsComObject(_ms(0)) Then Marshal.ReleaseComObject(_ms(0))
             _ms = Nothing
         End If
 
-        Marshal.ReleaseComObject(devices)
+        If Marshal.IsComObject(devices) Then Marshal.ReleaseComObject(devices)
         Return filter
     End Function
 #End Region
@@ -310,7 +335,7 @@ Public Class RecordVideo
         fzz = Nothing
         rar = Nothing
         qq = Nothing
-        Marshal.ReleaseComObject(ismc)
+        If Marshal.IsComObject(ismc) Then Marshal.ReleaseComObject(ismc)
         ismc = Nothing
     End Sub
 #End Region

@@ -634,8 +634,21 @@ Namespace VideoLibrary
             Return listvi
         End Function
 
+        ''' <summary>
+        ''' Removes the first entry whose VideoGuidID equals VideoGuid. When nothing matches, the
+        ''' file is left unchanged.
+        ''' </summary>
         Public Sub DeleteVideo(ByVal VideoGuid As String)
-
+            Dim _sett As New Library.Software.Settings
+            Dim VideoPath As String = _sett.GetConfigPath() & "Video"
+            Dim rootXML As New Chilkat.Xml
+            rootXML.LoadXmlFile(VideoPath)
+            rootXML.FirstChild2()
+            Dim videonode As Chilkat.Xml = rootXML.FindNextRecord("VideoGuidID", VideoGuid)
+            If videonode Is Nothing Then Exit Sub
+            rootXML.GetRoot2()
+            videonode.RemoveFromTree()
+            rootXML.SaveXml(VideoPath)
         End Sub
 
     End Class

@@ -3,7 +3,7 @@ Namespace Library.InfoList
     ''' After the parameterless constructor, all Guid properties are Guid.Empty, ModDate is
     ''' DateTime.MinValue, ServerType is 0 and the strings are Nothing.
     ''' </summary>
-    Public Class ServerInfo
+    Partial Public Class ServerInfo
         Private _serverguid As Guid
         Private _password As String
         Private _servername As String

@@ -1,0 +1,156 @@
+Imports System.Diagnostics
+Imports System.Reflection
+Imports Landalia.Library.InfoList
+Imports Landalia.Library.Software
+
+''' <summary>
+''' The video sites' account test, a broadcast to them and the feedback, against the stand-in sites that
+''' stubs/start-sites starts: their accounts are those of stubs/sites/accounts.txt, and what they keep is read
+''' from their data folder.
+''' </summary>
+<Collection("Config folder")>
+Public Class SitesTests
+    Implements IDisposable
+
+    Private ReadOnly settings As New Settings
+    Private ReadOnly optionsFile As String = settings.GetConfigPath() & "options"
+    Private ReadOnly savedOptions As Byte() = If(File.Exists(optionsFile), File.ReadAllBytes(optionsFile), Nothing)
+    Private ReadOnly folder As String = Path.Combine(Path.GetTempPath(), "landalia-sites-" & Guid.NewGuid.ToString("N"))
+    Private ReadOnly dataFolder As String = If(Environment.GetEnvironmentVariable("LANDALIA_SITES_DATA"), "/var/lib/landalia-sites")
+    ''' <summary>Captions of the message boxes closed while the last Answering ran.</summary>
+    Private ReadOnly messages As New List(Of String)
+
+    Public Sub New()
+        Directory.CreateDirectory(folder)
+        SharedValue.UserID = -1
+        SharedValue.UserCancel = False
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If savedOptions Is Nothing Then File.Delete(optionsFile) Else File.WriteAllBytes(optionsFile, savedOptions)
+        Directory.Delete(folder, True)
+    End Sub
+
+    Private Shared Function Find(Of T As Control)(form As Form, name As String) As T
+        Return CType(form.Controls.Find(name, True)(0), T)
+    End Function
+
+    ''' <summary>Runs work, closing each message box it opens and keeping its caption in messages.</summary>
+    Private Sub Answering(work As Action)
+        messages.Clear()
+        Dim closer As New Timer With {.Interval = 300}
+        AddHandler closer.Tick,
+            Sub()
+                For Each open As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                    If open.Modal AndAlso open.GetType().Name.Contains("MessageBox") Then
+                        messages.Add(open.Text)
+                        open.Close()
+                    End If
+                Next
+            End Sub
+        closer.Start()
+        Try
+            work()
+        Finally
+            closer.Stop()
+        End Try
+    End Sub
+
+    ''' <summary>The records the stand-in sites keep in name.tsv: name=value pairs, values url-encoded.</summary>
+    Private Function Records(name As String) As List(Of Dictionary(Of String, String))
+        Dim file As String = Path.Combine(dataFolder, name & ".tsv")
+        If Not IO.File.Exists(file) Then Return New List(Of Dictionary(Of String, String))
+        Return IO.File.ReadAllLines(file).Select(
+            Function(line) line.Split(ControlChars.Tab).Where(Function(p) p.Contains("=")).ToDictionary(
+                Function(p) p.Substring(0, p.IndexOf("="c)), Function(p) Uri.UnescapeDataString(p.Substring(p.IndexOf("="c) + 1)))).ToList()
+    End Function
+
+    ''' <summary>AddEditAccounts.TestConnection for a site type, with the user name and password typed.</summary>
+    Private Function TestConnection(type As Integer, user As String, password As String) As Boolean
+        Using form As New AddEditAccounts
+            Find(Of TextBox)(form, "txtusername").Text = user
+            Find(Of TextBox)(form, "txtpassword").Text = password
+            Dim test As MethodInfo = GetType(AddEditAccounts).GetMethod("TestConnection", BindingFlags.NonPublic Or BindingFlags.Instance)
+            Dim passed As Boolean
+            Answering(Sub() passed = CBool(test.Invoke(form, New Object() {type})))
+            Return passed
+        End Using
+    End Function
+
+    <Theory>
+    <InlineData(1006, "dmuser", "dmpass123")>
+    <InlineData(1005, "vduser", "vdpass123")>
+    <InlineData(1009, "blipuser", "blippass123")>
+    Public Sub AccountTestPassesWithTheSiteAccountOnly(type As Integer, user As String, password As String)
+        Assert.True(TestConnection(type, user, password))
+        Assert.False(TestConnection(type, user, password & "x"))
+    End Sub
+
+    <Fact>
+    Public Sub BroadcastStoresTheVideoOnDailymotionViddlerAndBlip()
+        Dim options As OptionsInfo = settings.GetOptions()
+        options.WorkingDirectory = folder & "\"
+        options.EnablePopupNotification = False
+        options.EnableVideoArchives = False
+        options.YoutubeExpress = False
+        settings.SaveOptions(options)
+        Dim accounts As ServerInfo() = {
+            New ServerInfo With {.ServerGuid = Guid.NewGuid, .ServerName = "Test Dailymotion", .ServerType = 1006, .UserName = "dmuser", .Password = "dmpass123"},
+            New ServerInfo With {.ServerGuid = Guid.NewGuid, .ServerName = "Test Viddler", .ServerType = 1005, .UserName = "vduser", .Password = "vdpass123"},
+            New ServerInfo With {.ServerGuid = Guid.NewGuid, .ServerName = "Test Blip", .ServerType = 1009, .UserName = "blipuser", .Password = "blippass123"}}
+        For Each account As ServerInfo In accounts
+            settings.SaveServer(account)
+        Next
+        Dim clip As String = Path.Combine(folder, "clip.avi")
+        Process.Start(New ProcessStartInfo("/usr/bin/ffmpeg", "-v error -y -f lavfi -i testsrc=size=320x240:rate=25:duration=3 -f lavfi -i sine=duration=3 " & clip) With {.UseShellExecute = False}).WaitForExit()
+        Dim title As String = "Sites test " & Guid.NewGuid.ToString("N").Substring(0, 8)
+
+        ' The main window as the program reaches it: its default instance.
+        Dim forms As Object = GetType(Landalia2).Assembly.GetType("Landalia.My.MyProject").GetProperty("Forms", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
+        Dim main As Landalia2 = CType(forms.GetType().GetProperty("Landalia2").GetValue(forms), Landalia2)
+        Try
+            main.Show()
+            Application.DoEvents()
+            main.AddVideo(clip)
+            For Each item As ListViewItem In Find(Of ListView)(main, "ListViewDestinations").Items
+                item.Checked = accounts.Any(Function(a) a.ServerGuid.ToString = item.SubItems(2).Text)
+            Next
+            Find(Of TextBox)(main, "txtvideotitle").Text = title
+            Answering(Sub() Find(Of Button)(main, "Broadcast").PerformClick())
+        Finally
+            main.Hide()
+            For Each account As ServerInfo In accounts
+                settings.DeleteServer(account.ServerGuid.ToString)
+            Next
+        End Try
+
+        Assert.Empty(messages)
+        For Each site As String In {"dailymotion", "viddler", "blip"}
+            Dim stored = Records("uploads").LastOrDefault(Function(r) r("site") = site AndAlso r.ContainsKey("title") AndAlso r("title") = title)
+            Assert.NotNull(stored)
+            Assert.True(New FileInfo(stored("file")).Length > 1000, site)
+            ' The program hands each site's page address on to the bridge.
+            Assert.Contains(Records("videos"), Function(r) r("title") = title AndAlso r("url") = stored("page"))
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub FeedbackIsSentAndKept()
+        Dim question As String = "Feedback test " & Guid.NewGuid.ToString("N") & vbCrLf & "100% & more"
+        Dim window As New Feedback(False)
+        AddHandler window.Shown,
+            Sub()
+                Find(Of TextBox)(window, "txtdescription").Text = question
+                Answering(Sub() Find(Of Button)(window, "submit").PerformClick())
+                If Not window.IsDisposed AndAlso window.Visible Then window.Close()
+            End Sub
+        window.ShowDialog()
+
+        Assert.Empty(messages)
+        Assert.True(window.IsDisposed)
+        Dim kept = Records("feedback").Last()
+        Assert.Equal(question, kept("question"))
+        Assert.Equal("3", kept("type"))
+        Assert.Equal("-1", kept("userid"))
+    End Sub
+End Class

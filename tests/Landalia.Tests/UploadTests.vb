@@ -1,0 +1,121 @@
+Imports System.Diagnostics
+Imports System.Reflection
+Imports Landalia.Library.InfoList
+Imports Landalia.Library.Software
+
+''' <summary>
+''' YouTube, Vimeo, the partner portal, Facebook and Twitter, against the stand-in sites that stubs/start-sites
+''' starts (accounts of stubs/sites/accounts.txt; what they keep is read from their data folder).
+''' </summary>
+<Collection("Config folder")>
+Public Class UploadTests
+    Implements IDisposable
+
+    Private ReadOnly settings As New Settings
+    Private ReadOnly optionsFile As String = settings.GetConfigPath() & "options"
+    Private ReadOnly savedOptions As Byte() = If(File.Exists(optionsFile), File.ReadAllBytes(optionsFile), Nothing)
+    Private ReadOnly folder As String = Path.Combine(Path.GetTempPath(), "landalia-upload-" & Guid.NewGuid.ToString("N"))
+    Private ReadOnly dataFolder As String = If(Environment.GetEnvironmentVariable("LANDALIA_SITES_DATA"), "/var/lib/landalia-sites")
+    Private Const PartnerAPP As String = "7d3f2b9e-4c1a-4e8b-9f6d-2a5c8e1b3d47"
+
+    Public Sub New()
+        Directory.CreateDirectory(folder)
+        SharedValue.UserID = -1
+        SharedValue.UserCancel = False
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If savedOptions Is Nothing Then File.Delete(optionsFile) Else File.WriteAllBytes(optionsFile, savedOptions)
+        Directory.Delete(folder, True)
+    End Sub
+
+    Private Shared Function Find(Of T As Control)(form As Form, name As String) As T
+        Return CType(form.Controls.Find(name, True)(0), T)
+    End Function
+
+    Private Function Records(name As String) As List(Of Dictionary(Of String, String))
+        Dim file As String = Path.Combine(dataFolder, name & ".tsv")
+        If Not IO.File.Exists(file) Then Return New List(Of Dictionary(Of String, String))
+        Return IO.File.ReadAllLines(file).Select(
+            Function(line) line.Split(ControlChars.Tab).Where(Function(p) p.Contains("=")).ToDictionary(
+                Function(p) p.Substring(0, p.IndexOf("="c)), Function(p) Uri.UnescapeDataString(p.Substring(p.IndexOf("="c) + 1)))).ToList()
+    End Function
+
+    ''' <summary>AddEditAccounts' connection test; for the partner type, after the domain search picked its module.</summary>
+    Private Function TestConnection(type As Integer, user As String, password As String) As Boolean
+        Using form As New AddEditAccounts
+            If type = 2000 Then
+                Find(Of TextBox)(form, "txtdomainname").Text = "dnnpartner.example"
+                Find(Of Button)(form, "Button1").PerformClick()
+            End If
+            Find(Of TextBox)(form, "txtusername").Text = user
+            Find(Of TextBox)(form, "txtpassword").Text = password
+            Dim test As MethodInfo = GetType(AddEditAccounts).GetMethod("TestConnection", BindingFlags.NonPublic Or BindingFlags.Instance)
+            Return CBool(test.Invoke(form, New Object() {type}))
+        End Using
+    End Function
+
+    <Theory>
+    <InlineData(1001, "ytuser@landalia.example", "ytpass123")>
+    <InlineData(2000, "dnnuser", "dnnpass123")>
+    Public Sub AccountTestPassesWithTheSiteAccountOnly(type As Integer, user As String, password As String)
+        Assert.True(TestConnection(type, user, password))
+        Assert.False(TestConnection(type, user, password & "x"))
+    End Sub
+
+    <Fact>
+    Public Sub BroadcastReachesYouTubeVimeoPartnerFacebookAndTwitter()
+        Dim options As OptionsInfo = settings.GetOptions()
+        options.WorkingDirectory = folder & "\"
+        options.EnablePopupNotification = False
+        options.EnableVideoArchives = False
+        options.YoutubeExpress = False
+        settings.SaveOptions(options)
+        Dim twitter As New ServerInfo With {.ServerGuid = Guid.NewGuid, .ServerName = "Test Twitter", .ServerType = 1007, .UserName = "tw6b1e8c4f2a9d3071", .Password = "twsecret9c2e7a4f1b3d"}
+        Dim accounts As ServerInfo() = {
+            New ServerInfo With {.ServerGuid = Guid.NewGuid, .ServerName = "Test YouTube", .ServerType = 1001, .UserName = "ytuser@landalia.example", .Password = "ytpass123"},
+            New ServerInfo With {.ServerGuid = Guid.NewGuid, .ServerName = "Test Vimeo", .ServerType = 1003, .UserName = "vm8d2f4b6a1c9e3757", .Password = "vmsecret5a1e9c3d7b2f"},
+            New ServerInfo With {.ServerGuid = Guid.NewGuid, .ServerName = "Test Partner", .ServerType = 2000, .UserName = "dnnuser", .Password = "dnnpass123", .APPID = New Guid(PartnerAPP)},
+            New ServerInfo With {.ServerGuid = Guid.NewGuid, .ServerName = "Test Facebook", .ServerType = 1002, .UserName = "Facebook Access code", .Password = "FBTOKEN-fb-user-7c1e9a"},
+            New ServerInfo With {.ServerGuid = Guid.NewGuid, .ServerName = "Test Blip", .ServerType = 1009, .UserName = "blipuser", .Password = "blippass123", .SelectedTwitterServer = twitter.ServerGuid}}
+        settings.SaveServer(twitter)
+        For Each account As ServerInfo In accounts
+            settings.SaveServer(account)
+        Next
+        Dim clip As String = Path.Combine(folder, "clip.avi")
+        Process.Start(New ProcessStartInfo("/usr/bin/ffmpeg", "-v error -y -f lavfi -i testsrc=size=320x240:rate=25:duration=3 -f lavfi -i sine=duration=3 " & clip) With {.UseShellExecute = False}).WaitForExit()
+        Dim title As String = "Upload test " & Guid.NewGuid.ToString("N").Substring(0, 8)
+
+        Dim forms As Object = GetType(Landalia2).Assembly.GetType("Landalia.My.MyProject").GetProperty("Forms", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
+        Dim main As Landalia2 = CType(forms.GetType().GetProperty("Landalia2").GetValue(forms), Landalia2)
+        Try
+            main.Show()
+            Application.DoEvents()
+            main.AddVideo(clip)
+            For Each item As ListViewItem In Find(Of ListView)(main, "ListViewDestinations").Items
+                item.Checked = accounts.Any(Function(a) a.ServerGuid.ToString = item.SubItems(2).Text)
+            Next
+            Find(Of TextBox)(main, "txtvideotitle").Text = title
+            Find(Of Button)(main, "Broadcast").PerformClick()
+        Finally
+            main.Hide()
+            settings.DeleteServer(twitter.ServerGuid.ToString)
+            For Each account As ServerInfo In accounts
+                settings.DeleteServer(account.ServerGuid.ToString)
+            Next
+        End Try
+
+        ' The program hands each site's page address on to the bridge.
+        Dim sent As List(Of String) = Records("videos").Where(Function(v) v("title") = title).Select(Function(v) v("url")).ToList()
+        Dim youtubePage As String = Nothing
+        For Each site As String In {"youtube", "vimeo", "dotnetnuke"}
+            Dim stored = Records("uploads").LastOrDefault(Function(r) r("site") = site AndAlso sent.Any(Function(url) url.StartsWith(r("page"))))
+            Assert.True(stored IsNot Nothing, site)
+            Assert.True(New FileInfo(stored("file")).Length > 1000, site)
+            If site = "youtube" Then youtubePage = stored("page")
+        Next
+        ' Facebook gets the YouTube page, Twitter the title and the Blip page.
+        Assert.Contains(Records("feed"), Function(r) r("link").StartsWith(youtubePage) AndAlso r("message") = title)
+        Assert.Contains(Records("tweets"), Function(r) r("status").StartsWith(title & " http://blip.tv/"))
+    End Sub
+End Class
