@@ -67,7 +67,7 @@ Namespace Chilkat
                 Return sb.ToString
             End Get
             Set(ByVal value As String)
-                For Each n As XmlNode In New ArrayList(m_node.ChildNodes)
+                For Each n As XmlNode In m_node.ChildNodes.Cast(Of XmlNode)().ToList()
                     If TypeOf n Is XmlText OrElse TypeOf n Is XmlCDataSection Then m_node.RemoveChild(n)
                 Next
                 If value <> "" Then m_node.PrependChild(m_node.OwnerDocument.CreateTextNode(value))
