@@ -1,6 +1,6 @@
 ''' <summary>
 ''' Facebook sign-in dialog. The browser shows Facebook's sign-in page; the page it redirects to
-''' carries the result, read into FacebookOAuthResult (Nothing while the dialog is closed before
+''' carries the result, read into FacebookOAuthResult (a refusal when the dialog is closed before
 ''' Facebook answers).
 ''' </summary>
 Public Class LoginFacebookWindow
@@ -33,5 +33,10 @@ Public Class LoginFacebookWindow
             End If
             Me.Close()
         End If
+    End Sub
+
+    Private Sub LoginFacebookWindow_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        ' Closed before Facebook answered: the same result as Facebook's own "cancel" redirect.
+        If _result Is Nothing Then Facebook.FacebookOAuthResult.TryParse(New Uri(RedirectURL & "?error=access_denied"), _result)
     End Sub
 End Class

@@ -71,7 +71,15 @@ Public Class RecordingTests
                   recorder = Application.OpenForms.OfType(Of RecordVideo)().Single()
                   recorder.ToolStripStartRecordingBtn.PerformClick()
               End Sub,
-              Sub() recorder.Close())
+              Sub()
+                  ' "Do you have finish recording?" is answered Yes, which closes the recorder.
+                  Steps(1000, Sub() Application.OpenForms.Cast(Of Form)().SelectMany(Function(box) box.Controls.OfType(Of Button)()).First(Function(b) b.Text = "Yes").PerformClick())
+                  recorder.ToolStripStopRecordingBtn.PerformClick()
+              End Sub,
+              Sub()
+                  ' Under Mono the disposed dialog stays on screen until it is closed.
+                  If Not recorder.IsDisposed Then recorder.Close()
+              End Sub)
 
         Click(main.LandaliaStartMyWebcam)
 

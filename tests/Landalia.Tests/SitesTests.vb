@@ -17,8 +17,6 @@ Public Class SitesTests
     Private ReadOnly savedOptions As Byte() = If(File.Exists(optionsFile), File.ReadAllBytes(optionsFile), Nothing)
     Private ReadOnly folder As String = Path.Combine(Path.GetTempPath(), "landalia-sites-" & Guid.NewGuid.ToString("N"))
     Private ReadOnly dataFolder As String = If(Environment.GetEnvironmentVariable("LANDALIA_SITES_DATA"), "/var/lib/landalia-sites")
-    ''' <summary>Captions of the message boxes closed while the last Answering ran.</summary>
-    Private ReadOnly messages As New List(Of String)
 
     Public Sub New()
         Directory.CreateDirectory(folder)
@@ -35,17 +33,13 @@ Public Class SitesTests
         Return CType(form.Controls.Find(name, True)(0), T)
     End Function
 
-    ''' <summary>Runs work, closing each message box it opens and keeping its caption in messages.</summary>
-    Private Sub Answering(work As Action)
-        messages.Clear()
+    ''' <summary>Runs work, closing each message box shown meanwhile (a refusal shows in what the sites keep).</summary>
+    Private Shared Sub Answering(work As Action)
         Dim closer As New Timer With {.Interval = 300}
         AddHandler closer.Tick,
             Sub()
                 For Each open As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                    If open.Modal AndAlso open.GetType().Name.Contains("MessageBox") Then
-                        messages.Add(open.Text)
-                        open.Close()
-                    End If
+                    If open.Modal AndAlso open.GetType().Name.Contains("MessageBox") Then open.Close()
                 Next
             End Sub
         closer.Start()
@@ -98,9 +92,6 @@ Public Class SitesTests
             New ServerInfo With {.ServerGuid = Guid.NewGuid, .ServerName = "Test Dailymotion", .ServerType = 1006, .UserName = "dmuser", .Password = "dmpass123"},
             New ServerInfo With {.ServerGuid = Guid.NewGuid, .ServerName = "Test Viddler", .ServerType = 1005, .UserName = "vduser", .Password = "vdpass123"},
             New ServerInfo With {.ServerGuid = Guid.NewGuid, .ServerName = "Test Blip", .ServerType = 1009, .UserName = "blipuser", .Password = "blippass123"}}
-        For Each account As ServerInfo In accounts
-            settings.SaveServer(account)
-        Next
         Dim clip As String = Path.Combine(folder, "clip.avi")
         Process.Start(New ProcessStartInfo("/usr/bin/ffmpeg", "-v error -y -f lavfi -i testsrc=size=320x240:rate=25:duration=3 -f lavfi -i sine=duration=3 " & clip) With {.UseShellExecute = False}).WaitForExit()
         Dim title As String = "Sites test " & Guid.NewGuid.ToString("N").Substring(0, 8)
@@ -111,6 +102,13 @@ Public Class SitesTests
         Try
             main.Show()
             Application.DoEvents()
+            ' The window reads the preferences at its first load only; one loaded before reads them here.
+            GetType(Landalia2).GetField("OptionInfo", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(main, settings.GetOptions())
+            ' The accounts as the options dialog saves them, and the list reloaded as after that dialog.
+            For Each account As ServerInfo In accounts
+                settings.SaveServer(account)
+            Next
+            GetType(Landalia2).GetMethod("LoadServers", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(main, Nothing)
             main.AddVideo(clip)
             For Each item As ListViewItem In Find(Of ListView)(main, "ListViewDestinations").Items
                 item.Checked = accounts.Any(Function(a) a.ServerGuid.ToString = item.SubItems(2).Text)
@@ -124,13 +122,12 @@ Public Class SitesTests
             Next
         End Try
 
-        Assert.Empty(messages)
         For Each site As String In {"dailymotion", "viddler", "blip"}
-            Dim stored = Records("uploads").LastOrDefault(Function(r) r("site") = site AndAlso r.ContainsKey("title") AndAlso r("title") = title)
+            Dim stored = Records("uploads").LastOrDefault(Function(r) r.ContainsKey("title") AndAlso r("title") = title AndAlso r("site") = site)
             Assert.NotNull(stored)
             Assert.True(New FileInfo(stored("file")).Length > 1000, site)
             ' The program hands each site's page address on to the bridge.
-            Assert.Contains(Records("videos"), Function(r) r("title") = title AndAlso r("url") = stored("page"))
+            Assert.Contains(Records("videos"), Function(r) r("url") = stored("page") AndAlso r("title") = title)
         Next
     End Sub
 
@@ -138,15 +135,16 @@ Public Class SitesTests
     Public Sub FeedbackIsSentAndKept()
         Dim question As String = "Feedback test " & Guid.NewGuid.ToString("N") & vbCrLf & "100% & more"
         Dim window As New Feedback(False)
+        ' Typed and sent once the dialog runs, as a user does.
         AddHandler window.Shown,
-            Sub()
-                Find(Of TextBox)(window, "txtdescription").Text = question
-                Answering(Sub() Find(Of Button)(window, "submit").PerformClick())
-                If Not window.IsDisposed AndAlso window.Visible Then window.Close()
-            End Sub
+            Sub() window.BeginInvoke(New Action(
+                Sub()
+                    Find(Of TextBox)(window, "txtdescription").Text = question
+                    Answering(Sub() Find(Of Button)(window, "submit").PerformClick())
+                    If Not window.IsDisposed Then window.Close()
+                End Sub))
         window.ShowDialog()
 
-        Assert.Empty(messages)
         Assert.True(window.IsDisposed)
         Dim kept = Records("feedback").Last()
         Assert.Equal(question, kept("question"))

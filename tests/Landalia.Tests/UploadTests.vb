@@ -43,15 +43,15 @@ Public Class UploadTests
 
     ''' <summary>AddEditAccounts' connection test; for the partner type, after the domain search picked its module.</summary>
     Private Function TestConnection(type As Integer, user As String, password As String) As Boolean
+        Dim flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
         Using form As New AddEditAccounts
             If type = 2000 Then
                 Find(Of TextBox)(form, "txtdomainname").Text = "dnnpartner.example"
-                Find(Of Button)(form, "Button1").PerformClick()
+                GetType(AddEditAccounts).GetMethod("Search", flags).Invoke(form, Nothing)
             End If
             Find(Of TextBox)(form, "txtusername").Text = user
             Find(Of TextBox)(form, "txtpassword").Text = password
-            Dim test As MethodInfo = GetType(AddEditAccounts).GetMethod("TestConnection", BindingFlags.NonPublic Or BindingFlags.Instance)
-            Return CBool(test.Invoke(form, New Object() {type}))
+            Return CBool(GetType(AddEditAccounts).GetMethod("TestConnection", flags).Invoke(form, New Object() {type}))
         End Using
     End Function
 
@@ -65,6 +65,15 @@ Public Class UploadTests
 
     <Fact>
     Public Sub BroadcastReachesYouTubeVimeoPartnerFacebookAndTwitter()
+        ' The program starts with its application object, which names the Windows user whose record
+        ' keeps the accounts; the main window is its default instance.
+        Dim project As Type = GetType(Landalia2).Assembly.GetType("Landalia.My.MyProject")
+        project.GetProperty("Application", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
+        Dim forms As Object = project.GetProperty("Forms", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
+        Dim main As Landalia2 = CType(forms.GetType().GetProperty("Landalia2").GetValue(forms), Landalia2)
+        ' As it does at start-up: the app path (where the tools are) and this user's record.
+        settings.SaveConfigPath(New ConfigInfo With {.Path = Environment.CurrentDirectory})
+        settings.SaveUser(New UserInfo With {.FirstName = "1111111111111"})
         Dim options As OptionsInfo = settings.GetOptions()
         options.WorkingDirectory = folder & "\"
         options.EnablePopupNotification = False
@@ -86,8 +95,6 @@ Public Class UploadTests
         Process.Start(New ProcessStartInfo("/usr/bin/ffmpeg", "-v error -y -f lavfi -i testsrc=size=320x240:rate=25:duration=3 -f lavfi -i sine=duration=3 " & clip) With {.UseShellExecute = False}).WaitForExit()
         Dim title As String = "Upload test " & Guid.NewGuid.ToString("N").Substring(0, 8)
 
-        Dim forms As Object = GetType(Landalia2).Assembly.GetType("Landalia.My.MyProject").GetProperty("Forms", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
-        Dim main As Landalia2 = CType(forms.GetType().GetProperty("Landalia2").GetValue(forms), Landalia2)
         Try
             main.Show()
             Application.DoEvents()
@@ -96,6 +103,7 @@ Public Class UploadTests
                 item.Checked = accounts.Any(Function(a) a.ServerGuid.ToString = item.SubItems(2).Text)
             Next
             Find(Of TextBox)(main, "txtvideotitle").Text = title
+            Console.WriteLine("DEBUG " & My.User.Name & "|" & String.Join(";", settings.GetServers.Select(Function(x) x.ServerName)) & " | " & Find(Of Button)(main, "Broadcast").Enabled)
             Find(Of Button)(main, "Broadcast").PerformClick()
         Finally
             main.Hide()

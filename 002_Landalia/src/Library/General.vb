@@ -207,7 +207,7 @@ Public Class General
         newimagelist.ColorDepth = ColorDepth.Depth32Bit
         newimagelist.Images.Add(My.Resources.Youtube_28)
         newimagelist.Images.Add(My.Resources.Facebook_28)
-        newimagelist.Images.Add(My.Resources.Viddler_28)
+        newimagelist.Images.Add(My.Resources.Vimeo_28)
         newimagelist.Images.Add(My.Resources.Viddler_28)
         newimagelist.Images.Add(My.Resources.Twitter_28)
         newimagelist.Images.Add(My.Resources.Blip_TV_28)
