@@ -70,6 +70,8 @@ Public Class UploadTests
         Dim project As Type = GetType(Landalia2).Assembly.GetType("Landalia.My.MyProject")
         project.GetProperty("Application", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
         Dim forms As Object = project.GetProperty("Forms", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
+        ' A new main window, as at start, so that its Shown lists the accounts saved below.
+        forms.GetType().GetProperty("Landalia2").SetValue(forms, Nothing)
         Dim main As Landalia2 = CType(forms.GetType().GetProperty("Landalia2").GetValue(forms), Landalia2)
         ' As it does at start-up: the app path (where the tools are) and this user's record.
         settings.SaveConfigPath(New ConfigInfo With {.Path = Environment.CurrentDirectory})
@@ -103,7 +105,6 @@ Public Class UploadTests
                 item.Checked = accounts.Any(Function(a) a.ServerGuid.ToString = item.SubItems(2).Text)
             Next
             Find(Of TextBox)(main, "txtvideotitle").Text = title
-            Console.WriteLine("DEBUG " & My.User.Name & "|" & String.Join(";", settings.GetServers.Select(Function(x) x.ServerName)) & " | " & Find(Of Button)(main, "Broadcast").Enabled)
             Find(Of Button)(main, "Broadcast").PerformClick()
         Finally
             main.Hide()
