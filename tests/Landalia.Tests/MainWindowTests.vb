@@ -25,4 +25,41 @@ Public Class MainWindowTests
             If saved Is Nothing Then File.Delete(optionsFile) Else File.WriteAllBytes(optionsFile, saved)
         End Try
     End Sub
+
+    ''' <summary>
+    ''' J1 and J12: the user saved by a sign-in is signed in again when the main window starts (against the
+    ''' stand-in bridge), and a click on the sign-in label, answered Yes, signs out.
+    ''' </summary>
+    <Fact>
+    Public Sub SavedUserIsSignedInAtStartAndSignsOut()
+        Dim settings As New Settings
+        Dim optionsFile As String = settings.GetConfigPath() & "options"
+        Dim saved As Byte() = If(File.Exists(optionsFile), File.ReadAllBytes(optionsFile), Nothing)
+        Try
+            Assert.True(LandaliaFunction.LoginAuthorization("demo@landalia.example", "demo1234", False))
+            SharedValue.UserID = -1
+            Global.Landalia.My.MyProject.Forms.Landalia2 = Nothing
+            Dim main As Landalia2 = Global.Landalia.My.MyProject.Forms.Landalia2
+            main.Show()
+            Application.DoEvents()
+            Assert.Equal(1001, SharedValue.UserID)
+            Assert.Equal("Welcome Demo User you are connected", main.notconnected.LabelText)
+
+            Dim answer As New Timer With {.Interval = 500}
+            AddHandler answer.Tick, Sub()
+                                        answer.Stop()
+                                        Application.OpenForms.Cast(Of Form)().SelectMany(Function(box) box.Controls.OfType(Of Button)()).First(Function(b) b.Text = "Yes").PerformClick()
+                                    End Sub
+            answer.Start()
+            GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(main.notconnected, {EventArgs.Empty})
+            Assert.Equal(-1, SharedValue.UserID)
+            Assert.Equal("Not connected", main.notconnected.LabelText)
+            Assert.Equal("", settings.GetUser().LandaliaUserName)
+            main.Close()
+        Finally
+            SharedValue.UserID = -1
+            If saved Is Nothing Then File.Delete(optionsFile) Else File.WriteAllBytes(optionsFile, saved)
+        End Try
+    End Sub
 End Class
+
