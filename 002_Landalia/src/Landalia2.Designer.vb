@@ -1003,6 +1003,7 @@ Partial Class Landalia2
         Me.Controls.Add(Me.Panel2)
         Me.Controls.Add(Me.Paneltop)
         Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
+        Me.KeyPreview = True
         Me.ImeMode = System.Windows.Forms.ImeMode.Off
         Me.IsMdiContainer = True
         Me.MainMenuStrip = Me.MenuStrip1
