@@ -20,9 +20,7 @@ Public Class JobsTests
 
     Public Sub New()
         SharedValue.UserID = -1
-        ' The program starts with its application object, which names the Windows user whose record keeps
-        ' the preferences and accounts; then a new main window, which reads those saved before it is shown.
-        Assert.NotNull(Global.Landalia.My.MyProject.Application)
+        ' A new main window, which reads the preferences and accounts saved before it is shown.
         Global.Landalia.My.MyProject.Forms.Landalia2 = Nothing
     End Sub
 

@@ -14,9 +14,11 @@ Public Class RecordingTests
     Private ReadOnly savedOptions As Byte() = If(File.Exists(optionsFile), File.ReadAllBytes(optionsFile), Nothing)
     Private ReadOnly folder As String = Path.Combine(Path.GetTempPath(), "landalia-rec-" & Guid.NewGuid.ToString("N"))
     ' The main window's default instance, the one the screen recorder hands its file to.
-    Private ReadOnly main As Landalia2 = Global.Landalia.My.MyProject.Forms.Landalia2
+    Private ReadOnly main As Landalia2
 
     Public Sub New()
+        Global.Landalia.My.MyProject.Forms.Landalia2 = Nothing
+        main = Global.Landalia.My.MyProject.Forms.Landalia2
         ' Loading the main window writes the default options; recordings then go to this folder.
         main.Show()
         Pump(500)

@@ -96,19 +96,15 @@ Public Class SitesTests
         Process.Start(New ProcessStartInfo("/usr/bin/ffmpeg", "-v error -y -f lavfi -i testsrc=size=320x240:rate=25:duration=3 -f lavfi -i sine=duration=3 " & clip) With {.UseShellExecute = False}).WaitForExit()
         Dim title As String = "Sites test " & Guid.NewGuid.ToString("N").Substring(0, 8)
 
-        ' The main window as the program reaches it: its default instance.
-        Dim forms As Object = GetType(Landalia2).Assembly.GetType("Landalia.My.MyProject").GetProperty("Forms", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
-        Dim main As Landalia2 = CType(forms.GetType().GetProperty("Landalia2").GetValue(forms), Landalia2)
+        ' A new main window (its default instance), as at start, which lists the accounts saved here.
+        For Each account As ServerInfo In accounts
+            settings.SaveServer(account)
+        Next
+        Global.Landalia.My.MyProject.Forms.Landalia2 = Nothing
+        Dim main As Landalia2 = Global.Landalia.My.MyProject.Forms.Landalia2
         Try
             main.Show()
             Application.DoEvents()
-            ' The window reads the preferences at its first load only; one loaded before reads them here.
-            GetType(Landalia2).GetField("OptionInfo", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(main, settings.GetOptions())
-            ' The accounts as the options dialog saves them, and the list reloaded as after that dialog.
-            For Each account As ServerInfo In accounts
-                settings.SaveServer(account)
-            Next
-            GetType(Landalia2).GetMethod("LoadServers", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(main, Nothing)
             main.AddVideo(clip)
             For Each item As ListViewItem In Find(Of ListView)(main, "ListViewDestinations").Items
                 item.Checked = accounts.Any(Function(a) a.ServerGuid.ToString = item.SubItems(2).Text)

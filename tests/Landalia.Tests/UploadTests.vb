@@ -65,14 +65,9 @@ Public Class UploadTests
 
     <Fact>
     Public Sub BroadcastReachesYouTubeVimeoPartnerFacebookAndTwitter()
-        ' The program starts with its application object, which names the Windows user whose record
-        ' keeps the accounts; the main window is its default instance.
-        Dim project As Type = GetType(Landalia2).Assembly.GetType("Landalia.My.MyProject")
-        project.GetProperty("Application", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
-        Dim forms As Object = project.GetProperty("Forms", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
-        ' A new main window, as at start, so that its Shown lists the accounts saved below.
-        forms.GetType().GetProperty("Landalia2").SetValue(forms, Nothing)
-        Dim main As Landalia2 = CType(forms.GetType().GetProperty("Landalia2").GetValue(forms), Landalia2)
+        ' A new main window (its default instance), as at start, so that its Shown lists the accounts saved below.
+        Global.Landalia.My.MyProject.Forms.Landalia2 = Nothing
+        Dim main As Landalia2 = Global.Landalia.My.MyProject.Forms.Landalia2
         ' As it does at start-up: the app path (where the tools are) and this user's record.
         settings.SaveConfigPath(New ConfigInfo With {.Path = Environment.CurrentDirectory})
         settings.SaveUser(New UserInfo With {.FirstName = "1111111111111"})
