@@ -1,5 +1,3 @@
-Imports DirectShowLib
-
 ''' <summary>
 ''' Video capture devices, shared by RecordVideo (device combo) and Options (video device list).
 ''' </summary>
@@ -10,7 +8,7 @@ Public Module VideoDevices
     Public Function GetVideoDeviceCollection() As Collection
         Dim names As New Collection
         Try
-            For Each device As DsDevice In DsDevice.GetDevicesOfCat(FilterCategory.VideoInputDevice)
+            For Each device As DirectShowLib.DsDevice In DirectShowLib.DsDevice.GetDevicesOfCat(DirectShowLib.FilterCategory.VideoInputDevice)
                 names.Add(device.Name)
             Next
         Catch ex As Exception

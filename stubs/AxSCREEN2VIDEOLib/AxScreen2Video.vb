@@ -2,12 +2,6 @@
 ' that records the X display ($DISPLAY, whole screen or the CaptureArea percentages) to FileName at
 ' FPS through ffmpeg's x11grab, with the stand-in microphone's test tone, and ends the file cleanly
 ' on Stop. Its device and codec lists implement the interfaces of SCREEN2VIDEOLib.
-Imports System.Collections
-Imports System.ComponentModel
-Imports System.Diagnostics
-Imports System.Drawing
-Imports System.IO
-Imports System.Windows.Forms
 
 Namespace AxSCREEN2VIDEOLib
 

@@ -2,12 +2,6 @@
 ' WMPLib types: a plain renderer that shows a blank panel. It keeps the play state and a position
 ' that advances while playing, up to the media's length (read with Debian's ffprobe), and raises
 ' PlayStateChange on each change.
-Imports System.ComponentModel
-Imports System.Diagnostics
-Imports System.Drawing
-Imports System.Globalization
-Imports System.IO
-Imports System.Windows.Forms
 
 Namespace WMPLib
 

@@ -2,8 +2,6 @@
 ' A working replacement over System.Security.Cryptography: Rijndael (CBC, PKCS7 padding, zero IV)
 ' with a 256-bit key made from the pass phrase, so the same text always gives the same cipher text.
 ' UnlockComponent accepts no key.
-Imports System.Security.Cryptography
-Imports System.Text
 
 Namespace Chilkat
     Public Class Crypt

@@ -1,9 +1,6 @@
 ' Stand-in for the Chilkat HTTP component (Chilkat.Http), which no package registry serves.
 ' A working replacement over System.Net with only the members the program calls. Like the library,
 ' it does not check server certificates, and UnlockComponent accepts no key.
-Imports System.IO
-Imports System.Net
-Imports System.Text
 
 Namespace Chilkat
     Public Class Http

@@ -1,7 +1,5 @@
 ' Stand-in for the Chilkat HTTP request object (Chilkat.HttpRequest), which no package registry
 ' serves: a method, a path and the parameters Http.SynchronousRequest sends as a query or form body.
-Imports System.Collections.Generic
-Imports System.Text
 
 Namespace Chilkat
     Public Class HttpRequest

@@ -2,11 +2,6 @@
 ' A working replacement over System.Net: POSTs the referenced files as one multipart/form-data
 ' body, in a background thread (BeginUpload) or in the caller's (BlockingUpload), and reports the
 ' share of the body sent so far. Like the library, it does not check server certificates.
-Imports System.Collections.Generic
-Imports System.IO
-Imports System.Net
-Imports System.Text
-Imports System.Threading
 
 Namespace Chilkat
     Public Class Upload

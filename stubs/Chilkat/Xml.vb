@@ -1,10 +1,6 @@
 ' Stand-in for the Chilkat XML component (Chilkat.Xml), which no package registry serves.
 ' A working replacement over System.Xml with only the members the program calls: an Xml object
 ' points at one element of a document and the navigation calls move it or return a new pointer.
-Imports System.IO
-Imports System.Text
-Imports System.Text.RegularExpressions
-Imports System.Xml
 
 Namespace Chilkat
     Public Class Xml

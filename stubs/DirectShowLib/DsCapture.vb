@@ -1,12 +1,6 @@
 ' Stand-in for DirectShow capture devices and graphs (DirectShowLib): one stand-in camera and one
 ' stand-in microphone, and a capture graph that, when it runs with an output file set, records a
 ' test picture and tone to that AVI through Debian's ffmpeg, and ends the file when it is stopped.
-Imports System.Collections.Generic
-Imports System.Diagnostics
-Imports System.Drawing
-Imports System.IO
-Imports System.Runtime.InteropServices
-Imports System.Runtime.InteropServices.ComTypes
 
 Namespace DirectShowLib
 

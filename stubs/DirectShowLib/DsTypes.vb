@@ -1,8 +1,6 @@
 ' Stand-in for DirectShowLib (the .NET wrapper of DirectShow capture): the interfaces, enums, GUID
 ' holders and format types RecordVideo and Landalia2 use. The device, filters and graph behind them
 ' are in DsCapture.vb.
-Imports System.Runtime.InteropServices
-Imports System.Runtime.InteropServices.ComTypes
 
 Namespace DirectShowLib
 

@@ -1,13 +1,6 @@
 ' Stand-in for the Facebook SDK (FacebookClient, FacebookOAuthResult): calls the Graph API at
 ' https://graph.facebook.com (the stand-in Graph server here) over HTTPS with System.Net and reads its
 ' JSON replies with JavaScriptSerializer; reads the sign-in result from the redirect URL.
-Imports System.Collections.Generic
-Imports System.Collections.Specialized
-Imports System.IO
-Imports System.Net
-Imports System.Text
-Imports System.Web
-Imports System.Web.Script.Serialization
 
 Namespace Facebook
 

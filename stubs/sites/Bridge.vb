@@ -1,8 +1,6 @@
 ' Stand-in for the Landalia bridge API (bridge.example/DesktopModules/myvarchive/bridge.aspx): method= picks a
 ' function marked <BridgeMethod("name")> (in any file); it returns the XML after <result>, or throws
 ' BridgeError for a reply that is not completed. Users are the "landalia" accounts.
-Imports System.Collections.Generic
-Imports System.Reflection
 
 <AttributeUsage(AttributeTargets.Method, AllowMultiple:=False)>
 Public Class BridgeMethodAttribute

@@ -1,7 +1,6 @@
 ' Stand-in for the Dailymotion API (api.dailymotion.com) and its upload host (upload.dailymotion.com): a password
 ' grant gives the "dailymotion" account's token, /file/upload opens an upload slot on the upload host, the file
 ' posted there is stored, /me/videos makes it a video with its own id and /video/<id> gives its page URL.
-Imports System.Collections.Generic
 
 Public Class Dailymotion
     Public Const UploadHost As String = "upload.dailymotion.com"

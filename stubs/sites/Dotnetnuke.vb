@@ -4,7 +4,6 @@
 ' first = APPName, last = the site name of its user accounts, email = APPDescription.
 ' The module's Authentication.aspx signs in one of its accounts (True|TOKEN) and receiveUpload.aspx keeps the
 ' video sent with that token and answers its page.
-Imports System.Collections.Generic
 
 Public Class Dotnetnuke
     <Site("www.dnnpartner.example")>

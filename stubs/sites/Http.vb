@@ -1,8 +1,5 @@
 ' Stand-in web servers for Landalia: the request and reply a site handler works with, and the parsing of
 ' query strings, form bodies and multipart uploads.
-Imports System.Collections.Generic
-Imports System.Collections.Specialized
-Imports System.Text
 
 ''' <summary>One file part of a multipart/form-data body.</summary>
 Public Class UploadedFile

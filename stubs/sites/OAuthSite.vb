@@ -3,9 +3,6 @@
 ' the PIN (oauth_verifier), and the exchange of request token and PIN for the account's access token.
 ' Accounts: the application is a "<site>-app" account (user = consumer key, password = consumer secret); a user
 ' is a "<site>" account whose token column holds the access token and id column the access token secret.
-Imports System.Collections.Generic
-Imports System.Security.Cryptography
-Imports System.Text
 
 Public Class OAuthSite
     Private Class Pending

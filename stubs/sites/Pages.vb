@@ -1,6 +1,5 @@
 ' Stand-in for the video pages whose URLs the stand-in sites hand back (dai.ly, www.viddler.com, blip.tv and the
 ' archive's www.videoportal.example): a page for each stored upload, built from its record.
-Imports System.Collections.Generic
 
 Public Class Pages
     <Site("dai.ly", "www.viddler.com", "blip.tv", "www.videoportal.example")>

@@ -6,13 +6,6 @@
 ' host is a new file and nothing here changes. The bridge's methods are dispatched the same way inside
 ' Bridge.vb: a Function(req As Request) As String marked <BridgeMethod("name")>, in any file.
 ' Accounts come from accounts.txt beside the program (Store.vb); uploads and records go to the data folder.
-Imports System.Collections.Generic
-Imports System.IO
-Imports System.Net
-Imports System.Net.Sockets
-Imports System.Reflection
-Imports System.Text
-Imports System.Threading
 
 <AttributeUsage(AttributeTargets.Method, AllowMultiple:=False)>
 Public Class SiteAttribute

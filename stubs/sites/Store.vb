@@ -1,9 +1,6 @@
 ' Stand-in web servers for Landalia: the accounts (accounts.txt beside the program, plus accounts.txt in the data
 ' folder for those registered through the bridge), the records kept in the data folder (one <name>.tsv each, a
 ' line per record of tab-separated name=value pairs, values url-encoded) and the uploaded files (uploads/).
-Imports System.Collections.Generic
-Imports System.IO
-Imports System.Text
 
 Public Class Account
     Public Site As String

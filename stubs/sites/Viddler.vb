@@ -1,7 +1,6 @@
 ' Stand-in for the Viddler API v2 (api.viddler.com) and its upload endpoint (upload.viddler.com): users.auth gives
 ' the "viddler" account's token as session id, videos.prepareUpload names the endpoint and an upload token, and
 ' the file posted there is stored as a video with its own id and page URL.
-Imports System.Collections.Generic
 
 Public Class Viddler
     Public Const UploadHost As String = "upload.viddler.com"

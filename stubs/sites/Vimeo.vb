@@ -1,7 +1,6 @@
 ' Stand-in for Vimeo's Advanced API (vimeo.com/api/rest/v2, OAuth 1.0a with the PIN flow under vimeo.com/oauth):
 ' getTicket opens an upload ticket whose endpoint is vimeo.com/upload, the file posted there is kept, complete
 ' makes it a video with its own id and page (vimeo.com/<id>), setTitle and setDescription name it.
-Imports System.Collections.Generic
 
 Public Class Vimeo
     Private Class Ticket

@@ -2,7 +2,6 @@
 ' gives the "youtube" account's token as Auth; a direct upload to uploads.gdata.youtube.com with that token in
 ' "Authorization: GoogleLogin auth=" keeps the video (the "file" part; titles from the Atom "entry" part) and answers
 ' its Atom entry; www.youtube.com/watch?v=<id> is its page.
-Imports System.Collections.Generic
 
 Public Class YouTube
     <Site("www.google.com", "uploads.gdata.youtube.com", "www.youtube.com")>

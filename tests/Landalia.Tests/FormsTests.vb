@@ -1,6 +1,3 @@
-Imports System.Reflection
-Imports Landalia.Library.Software
-
 ''' <summary>
 ''' The program's own dialogs: the error window, the trim dialog and, against the stand-in bridge
 ''' (stubs/start-sites), sending by e-mail, signing in and registering.

@@ -1,9 +1,3 @@
-Imports System.Diagnostics
-Imports System.Reflection
-Imports System.Text.RegularExpressions
-Imports Landalia.Library.InfoList
-Imports Landalia.Library.Software
-
 ''' <summary>
 ''' The preferences (J6), the embed code (J10, against the stand-in archive server of stubs/start-sites) and
 ''' the About and Exit menu items (J14), each started from the main window as a user does.

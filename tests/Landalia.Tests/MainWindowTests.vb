@@ -1,5 +1,3 @@
-Imports Landalia.Library.Software
-
 ''' <summary>
 ''' J1: the main window starts, and its Load leaves the default options in the options file.
 ''' </summary>

@@ -1,6 +1,3 @@
-Imports System.Reflection
-Imports Landalia.Library.Software
-
 ''' <summary>
 ''' Webcam and screen recordings started from the main window, through the DirectShow and screen-capture
 ''' stand-ins.

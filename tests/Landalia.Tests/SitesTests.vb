@@ -1,8 +1,3 @@
-Imports System.Diagnostics
-Imports System.Reflection
-Imports Landalia.Library.InfoList
-Imports Landalia.Library.Software
-
 ''' <summary>
 ''' The video sites' account test, a broadcast to them and the feedback, against the stand-in sites that
 ''' stubs/start-sites starts: their accounts are those of stubs/sites/accounts.txt, and what they keep is read

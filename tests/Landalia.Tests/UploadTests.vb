@@ -1,8 +1,3 @@
-Imports System.Diagnostics
-Imports System.Reflection
-Imports Landalia.Library.InfoList
-Imports Landalia.Library.Software
-
 ''' <summary>
 ''' YouTube, Vimeo, the partner portal, Facebook and Twitter, against the stand-in sites that stubs/start-sites
 ''' starts (accounts of stubs/sites/accounts.txt; what they keep is read from their data folder).

@@ -1,8 +1,3 @@
-Imports System.Diagnostics
-Imports System.Globalization
-Imports Landalia.Library.InfoList
-Imports Landalia.Library.Software
-
 ''' <summary>
 ''' ffmpeg's probe (AddVideo), the encode (FFMPEG.ConvertVideo) and its cancel, through the ffmpeg.exe
 ''' and AtomicParsley.exe stand-ins and the x264 presets the build puts beside the program.

@@ -1,5 +1,3 @@
-Imports Chilkat
-
 Namespace Library
 ''' <summary>
 ''' Partner sites (DotNetNuke portals running the Landalia module), looked up on the bridge.
@@ -9,7 +7,7 @@ Public Class APP
     Public Function GetAPPListByDomainName(ByVal domainname As String) As List(Of InfoList.Landalia_APPInfo)
         Dim listapp As New List(Of InfoList.Landalia_APPInfo)
         Try
-            Dim myHttp As New Http
+            Dim myHttp As New Chilkat.Http
             myHttp.UnlockComponent(UnlockCode.GetHTTPUnlockCode())
             Dim url As String = LandaliaFunction.BridgeSSLURL & String.Format("?apikey={0}&method={1}&domainname={2}", LandaliaFunction.APIKEYBridge, "getapplistbydomainname", myHttp.UrlEncode(domainname))
             Dim strxml As String = myHttp.QuickGetStr(url)
@@ -34,7 +32,7 @@ Public Class APP
     Public Function GetAPPPublic(ByVal appid As Guid) As InfoList.Landalia_APPInfo
         Dim app As New InfoList.Landalia_APPInfo
         Try
-            Dim myHttp As New Http
+            Dim myHttp As New Chilkat.Http
             myHttp.UnlockComponent(UnlockCode.GetHTTPUnlockCode())
             Dim url As String = LandaliaFunction.BridgeSSLURL & String.Format("?apikey={0}&method={1}&appid={2}", LandaliaFunction.APIKEYBridge, "getapppublic", appid.ToString)
             Dim strxml As String = myHttp.QuickGetStr(url)

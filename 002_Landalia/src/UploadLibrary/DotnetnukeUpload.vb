@@ -1,4 +1,3 @@
-Imports Landalia.Library
 Namespace UploadLibrary
 ''' <summary>
 ''' Uploads to a partner DotNetNuke portal running the Landalia module. The portal, its sign-in page
@@ -7,10 +6,10 @@ Namespace UploadLibrary
 Public Class DotnetnukeUpload
     Private APIKey As String = "YOUR_ARCHIVE_API_KEY"
     Public UploadResult As Boolean = False
-    Private APPInfo As InfoList.Landalia_APPInfo
+    Private APPInfo As Library.InfoList.Landalia_APPInfo
     Private authCode As String
 
-    Public Function Authenticate(ByVal serverinfo As InfoList.ServerInfo, ByVal videoinfo As InfoList.VideoInfo) As Boolean
+    Public Function Authenticate(ByVal serverinfo As Library.InfoList.ServerInfo, ByVal videoinfo As Library.InfoList.VideoInfo) As Boolean
         Dim result As Boolean = False
         Try
             Dim app As New Library.APP
@@ -29,20 +28,20 @@ Public Class DotnetnukeUpload
                 result = True
             End If
         Catch ex As Exception
-            General.LogError(ex.ToString(), General.LogFrom.LandaliaVideoServices)
+            Library.General.LogError(ex.ToString(), Library.General.LogFrom.LandaliaVideoServices)
         End Try
         Return result
     End Function
 
-    Public Function UploadToDotnetnuke(ByVal videoinfo As InfoList.VideoInfo, ByVal serverinfo As InfoList.ServerInfo, ByVal progress As ProgressBar) As Boolean
+    Public Function UploadToDotnetnuke(ByVal videoinfo As Library.InfoList.VideoInfo, ByVal serverinfo As Library.InfoList.ServerInfo, ByVal progress As ProgressBar) As Boolean
         Dim Upsuccess As Boolean = False
         Dim Retry As Integer = 0
         Try
-            If SharedValue.UserCancel Then Exit Try
+            If Library.SharedValue.UserCancel Then Exit Try
             Dim http As New Chilkat.Http
             http.UnlockComponent(Landalia.Library.UnlockCode.GetHTTPUnlockCode)
             Dim poweredbystr As String = ""
-            If SharedValue.ProVersion = False Then poweredbystr = http.UrlEncode(SharedValue.PoweredBy)
+            If Library.SharedValue.ProVersion = False Then poweredbystr = http.UrlEncode(Library.SharedValue.PoweredBy)
 
             ' The module's receiveUpload.aspx sits beside its sign-in page.
             Dim site As New Uri(APPInfo.AuthentificationURL)
@@ -70,7 +69,7 @@ Public Class DotnetnukeUpload
 
                 Dim success As Boolean = upload.BeginUpload()
                 While upload.UploadInProgress
-                    If SharedValue.UserCancel Then
+                    If Library.SharedValue.UserCancel Then
                         videoinfo.UploadSuccess = False
                         upload.AbortUpload()
                         Exit Try
@@ -85,7 +84,7 @@ Public Class DotnetnukeUpload
                     videoxml.LoadXml(System.Text.Encoding.UTF8.GetString(upload.ResponseBody))
                     Dim videoURL As String = videoxml.GetChildContent("url")
                     If videoURL <> Nothing Then
-                        Library.LandaliaFunction.SaveURL(videoinfo, serverinfo, videoURL, InfoList.VideoTransactionType.Upload, "")
+                        Library.LandaliaFunction.SaveURL(videoinfo, serverinfo, videoURL, Library.InfoList.VideoTransactionType.Upload, "")
                         videoinfo.UploadSuccess = True
                         UploadResult = True
                         Upsuccess = True
@@ -94,9 +93,9 @@ Public Class DotnetnukeUpload
                 If Retry = 5 Then Exit While
             End While
         Catch ex As Exception
-            General.LogError(ex.ToString(), General.LogFrom.LandaliaLibrary)
+            Library.General.LogError(ex.ToString(), Library.General.LogFrom.LandaliaLibrary)
         End Try
-        SharedValue.VideoStatus = 1
+        Library.SharedValue.VideoStatus = 1
         Return Upsuccess
     End Function
 

@@ -1,4 +1,3 @@
-Imports Landalia.Library
 Namespace UploadLibrary
 Public Class TwitterUpdate
     'https://developer.twitter.com/en/docs/authentication/oauth-1-0a/pin-based-oauth
@@ -49,8 +48,8 @@ Public Class TwitterUpdate
     ''' <summary>
     ''' The access token as UserName and its secret as Password.
     ''' </summary>
-    Public Function GetAuthenticationCode() As InfoList.ServerInfo
-        Dim user As New InfoList.ServerInfo
+    Public Function GetAuthenticationCode() As Library.InfoList.ServerInfo
+        Dim user As New Library.InfoList.ServerInfo
         user.UserName = AccessToken
         user.Password = AccessTokenSecret
         Return user
@@ -59,7 +58,7 @@ Public Class TwitterUpdate
     ''' <summary>
     ''' Posts a status with the video's title and URL on the account of serverinfo.
     ''' </summary>
-    Public Function AddToTwitter(ByVal serverinfo As InfoList.ServerInfo, ByVal videolog As InfoList.VideoLogInfo) As Boolean
+    Public Function AddToTwitter(ByVal serverinfo As Library.InfoList.ServerInfo, ByVal videolog As Library.InfoList.VideoLogInfo) As Boolean
         Dim result As Boolean = False
         Try
             Dim http As New Chilkat.Http

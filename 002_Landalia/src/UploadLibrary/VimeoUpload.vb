@@ -1,4 +1,3 @@
-Imports Landalia.Library
 Namespace UploadLibrary
 Public Class VimeoUpload
     'https://vimeo.com/api/docs/upload (Advanced API, OAuth 1.0a)
@@ -34,8 +33,8 @@ Public Class VimeoUpload
     ''' Trades the request token and the PIN for an access token, returned as UserName, and its
     ''' secret, returned as Password; both are empty when Vimeo refuses.
     ''' </summary>
-    Public Function GetAccessToken(ByVal pin As String) As InfoList.ServerInfo
-        Dim user As New InfoList.ServerInfo
+    Public Function GetAccessToken(ByVal pin As String) As Library.InfoList.ServerInfo
+        Dim user As New Library.InfoList.ServerInfo
         Try
             Dim parameters As New Dictionary(Of String, String)
             parameters("oauth_verifier") = pin
@@ -48,7 +47,7 @@ Public Class VimeoUpload
         Return user
     End Function
 
-    Private Function CallMethod(ByVal serverinfo As InfoList.ServerInfo, ByVal method As String, ByVal parameters As Dictionary(Of String, String)) As Chilkat.Xml
+    Private Function CallMethod(ByVal serverinfo As Library.InfoList.ServerInfo, ByVal method As String, ByVal parameters As Dictionary(Of String, String)) As Chilkat.Xml
         parameters("method") = method
         Dim body As String = OAuth.Send(APIHost, APIPath, False, parameters, ConsumerKey, ConsumerSecret, serverinfo.UserName, serverinfo.Password)
         If body = Nothing Then Return Nothing
@@ -58,7 +57,7 @@ Public Class VimeoUpload
         Return xml
     End Function
 
-    Public Function Upload(ByVal serverinfo As InfoList.ServerInfo, ByVal videoinfo As InfoList.VideoInfo, ByVal progress As ProgressBar) As Boolean
+    Public Function Upload(ByVal serverinfo As Library.InfoList.ServerInfo, ByVal videoinfo As Library.InfoList.VideoInfo, ByVal progress As ProgressBar) As Boolean
         Dim Upsuccess As Boolean = False
         Try
             If Library.SharedValue.UserCancel Then Exit Try
@@ -141,7 +140,7 @@ Public Class VimeoUpload
             parameters("description") = description
             CallMethod(serverinfo, "vimeo.videos.setDescription", parameters)
 
-            Library.LandaliaFunction.SaveURL(videoinfo, serverinfo, "http://vimeo.com/" & videoid, InfoList.VideoTransactionType.Upload, "")
+            Library.LandaliaFunction.SaveURL(videoinfo, serverinfo, "http://vimeo.com/" & videoid, Library.InfoList.VideoTransactionType.Upload, "")
             videoinfo.UploadSuccess = True
             UploadResult = True
         Catch ex As Exception

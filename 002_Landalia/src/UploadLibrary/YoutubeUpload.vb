@@ -1,12 +1,11 @@
-Imports Landalia.Library
 Namespace UploadLibrary
 Public Class YoutubeUpload
 
     Private Const DeveloperKey As String = "YOUR_YOUTUBE_DEVELOPER_KEY"
     Public UploadResult As Boolean = False
     Public UIProgressBar As ProgressBar
-    Public ServerInfo As InfoList.ServerInfo
-    Public VideoInfo As InfoList.VideoInfo
+    Public ServerInfo As Library.InfoList.ServerInfo
+    Public VideoInfo As Library.InfoList.VideoInfo
     Private AuthToken As String
 
     Public Function AuthenticateYouTube() As Boolean
@@ -104,7 +103,7 @@ Public Class YoutubeUpload
                     Dim url As String = GetWatchURL(System.Text.Encoding.UTF8.GetString(upload.ResponseBody))
                     If url <> Nothing Then
                         Library.SharedValue.YoutubeURL = url
-                        Library.LandaliaFunction.SaveURL(VideoInfo, ServerInfo, url, InfoList.VideoTransactionType.Upload, "")
+                        Library.LandaliaFunction.SaveURL(VideoInfo, ServerInfo, url, Library.InfoList.VideoTransactionType.Upload, "")
                         VideoInfo.UploadSuccess = True
                         UploadResult = True
                         Upsuccess = True
