@@ -20,10 +20,6 @@ Public Class FormsTests
         If savedOptions Is Nothing Then File.Delete(optionsFile) Else File.WriteAllBytes(optionsFile, savedOptions)
     End Sub
 
-    Private Shared Function Find(Of T As Control)(form As Form, name As String) As T
-        Return CType(form.Controls.Find(name, True)(0), T)
-    End Function
-
     ''' <summary>
     ''' Shows the dialog, types the text boxes (name, text, ...), presses the button and returns what
     ''' ShowDialog gives. A message box the press opens is closed, its caption kept in messages; a

@@ -10,7 +10,6 @@ Public Class JobsTests
     Private ReadOnly optionsFile As String = settings.GetConfigPath() & "options"
     Private ReadOnly savedOptions As Byte() = If(File.Exists(optionsFile), File.ReadAllBytes(optionsFile), Nothing)
     Private ReadOnly folder As String = Path.Combine(Path.GetTempPath(), "landalia-jobs-" & Guid.NewGuid.ToString("N"))
-    Private ReadOnly dataFolder As String = If(Environment.GetEnvironmentVariable("LANDALIA_SITES_DATA"), "/var/lib/landalia-sites")
 
     Public Sub New()
         SharedValue.UserID = -1
@@ -105,9 +104,7 @@ Public Class JobsTests
         Dim id As String = Regex.Match(code, "vidid=([0-9a-f-]{36})""").Groups(1).Value
         Assert.NotEmpty(id)
         ' The archive server keeps the encoded video under that id, sent by the signed-in user.
-        Dim stored = File.ReadAllLines(Path.Combine(dataFolder, "uploads.tsv")).Select(
-            Function(line) line.Split(ControlChars.Tab).ToDictionary(Function(p) p.Substring(0, p.IndexOf("="c)), Function(p) Uri.UnescapeDataString(p.Substring(p.IndexOf("="c) + 1)))) _
-            .LastOrDefault(Function(r) r("site") = "landalia" AndAlso r("id") = id AndAlso r("file").EndsWith(".mp4"))
+        Dim stored = Records("uploads").LastOrDefault(Function(r) r("site") = "landalia" AndAlso r("id") = id AndAlso r("file").EndsWith(".mp4"))
         Assert.NotNull(stored)
         Assert.Equal("demo@landalia.example", stored("user"))
         Assert.Equal(title, stored("title"))

@@ -11,7 +11,6 @@ Public Class SitesTests
     Private ReadOnly optionsFile As String = settings.GetConfigPath() & "options"
     Private ReadOnly savedOptions As Byte() = If(File.Exists(optionsFile), File.ReadAllBytes(optionsFile), Nothing)
     Private ReadOnly folder As String = Path.Combine(Path.GetTempPath(), "landalia-sites-" & Guid.NewGuid.ToString("N"))
-    Private ReadOnly dataFolder As String = If(Environment.GetEnvironmentVariable("LANDALIA_SITES_DATA"), "/var/lib/landalia-sites")
 
     Public Sub New()
         Directory.CreateDirectory(folder)
@@ -23,10 +22,6 @@ Public Class SitesTests
         If savedOptions Is Nothing Then File.Delete(optionsFile) Else File.WriteAllBytes(optionsFile, savedOptions)
         Directory.Delete(folder, True)
     End Sub
-
-    Private Shared Function Find(Of T As Control)(form As Form, name As String) As T
-        Return CType(form.Controls.Find(name, True)(0), T)
-    End Function
 
     ''' <summary>Runs work, closing each message box shown meanwhile (a refusal shows in what the sites keep).</summary>
     Private Shared Sub Answering(work As Action)
@@ -45,23 +40,21 @@ Public Class SitesTests
         End Try
     End Sub
 
-    ''' <summary>The records the stand-in sites keep in name.tsv: name=value pairs, values url-encoded.</summary>
-    Private Function Records(name As String) As List(Of Dictionary(Of String, String))
-        Dim file As String = Path.Combine(dataFolder, name & ".tsv")
-        If Not IO.File.Exists(file) Then Return New List(Of Dictionary(Of String, String))
-        Return IO.File.ReadAllLines(file).Select(
-            Function(line) line.Split(ControlChars.Tab).Where(Function(p) p.Contains("=")).ToDictionary(
-                Function(p) p.Substring(0, p.IndexOf("="c)), Function(p) Uri.UnescapeDataString(p.Substring(p.IndexOf("="c) + 1)))).ToList()
-    End Function
-
-    ''' <summary>AddEditAccounts.TestConnection for a site type, with the user name and password typed.</summary>
+    ''' <summary>
+    ''' AddEditAccounts.TestConnection for a site type, with the user name and password typed; for the partner
+    ''' type, after the domain search picked its module.
+    ''' </summary>
     Private Function TestConnection(type As Integer, user As String, password As String) As Boolean
+        Dim flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
         Using form As New AddEditAccounts
+            If type = 2000 Then
+                Find(Of TextBox)(form, "txtdomainname").Text = "dnnpartner.example"
+                GetType(AddEditAccounts).GetMethod("Search", flags).Invoke(form, Nothing)
+            End If
             Find(Of TextBox)(form, "txtusername").Text = user
             Find(Of TextBox)(form, "txtpassword").Text = password
-            Dim test As MethodInfo = GetType(AddEditAccounts).GetMethod("TestConnection", BindingFlags.NonPublic Or BindingFlags.Instance)
             Dim passed As Boolean
-            Answering(Sub() passed = CBool(test.Invoke(form, New Object() {type})))
+            Answering(Sub() passed = CBool(GetType(AddEditAccounts).GetMethod("TestConnection", flags).Invoke(form, New Object() {type})))
             Return passed
         End Using
     End Function
@@ -70,6 +63,8 @@ Public Class SitesTests
     <InlineData(1006, "dmuser", "dmpass123")>
     <InlineData(1005, "vduser", "vdpass123")>
     <InlineData(1009, "blipuser", "blippass123")>
+    <InlineData(1001, "ytuser@landalia.example", "ytpass123")>
+    <InlineData(2000, "dnnuser", "dnnpass123")>
     Public Sub AccountTestPassesWithTheSiteAccountOnly(type As Integer, user As String, password As String)
         Assert.True(TestConnection(type, user, password))
         Assert.False(TestConnection(type, user, password & "x"))

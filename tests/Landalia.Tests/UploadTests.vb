@@ -10,7 +10,6 @@ Public Class UploadTests
     Private ReadOnly optionsFile As String = settings.GetConfigPath() & "options"
     Private ReadOnly savedOptions As Byte() = If(File.Exists(optionsFile), File.ReadAllBytes(optionsFile), Nothing)
     Private ReadOnly folder As String = Path.Combine(Path.GetTempPath(), "landalia-upload-" & Guid.NewGuid.ToString("N"))
-    Private ReadOnly dataFolder As String = If(Environment.GetEnvironmentVariable("LANDALIA_SITES_DATA"), "/var/lib/landalia-sites")
     Private Const PartnerAPP As String = "7d3f2b9e-4c1a-4e8b-9f6d-2a5c8e1b3d47"
 
     Public Sub New()
@@ -22,40 +21,6 @@ Public Class UploadTests
     Public Sub Dispose() Implements IDisposable.Dispose
         If savedOptions Is Nothing Then File.Delete(optionsFile) Else File.WriteAllBytes(optionsFile, savedOptions)
         Directory.Delete(folder, True)
-    End Sub
-
-    Private Shared Function Find(Of T As Control)(form As Form, name As String) As T
-        Return CType(form.Controls.Find(name, True)(0), T)
-    End Function
-
-    Private Function Records(name As String) As List(Of Dictionary(Of String, String))
-        Dim file As String = Path.Combine(dataFolder, name & ".tsv")
-        If Not IO.File.Exists(file) Then Return New List(Of Dictionary(Of String, String))
-        Return IO.File.ReadAllLines(file).Select(
-            Function(line) line.Split(ControlChars.Tab).Where(Function(p) p.Contains("=")).ToDictionary(
-                Function(p) p.Substring(0, p.IndexOf("="c)), Function(p) Uri.UnescapeDataString(p.Substring(p.IndexOf("="c) + 1)))).ToList()
-    End Function
-
-    ''' <summary>AddEditAccounts' connection test; for the partner type, after the domain search picked its module.</summary>
-    Private Function TestConnection(type As Integer, user As String, password As String) As Boolean
-        Dim flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
-        Using form As New AddEditAccounts
-            If type = 2000 Then
-                Find(Of TextBox)(form, "txtdomainname").Text = "dnnpartner.example"
-                GetType(AddEditAccounts).GetMethod("Search", flags).Invoke(form, Nothing)
-            End If
-            Find(Of TextBox)(form, "txtusername").Text = user
-            Find(Of TextBox)(form, "txtpassword").Text = password
-            Return CBool(GetType(AddEditAccounts).GetMethod("TestConnection", flags).Invoke(form, New Object() {type}))
-        End Using
-    End Function
-
-    <Theory>
-    <InlineData(1001, "ytuser@landalia.example", "ytpass123")>
-    <InlineData(2000, "dnnuser", "dnnpass123")>
-    Public Sub AccountTestPassesWithTheSiteAccountOnly(type As Integer, user As String, password As String)
-        Assert.True(TestConnection(type, user, password))
-        Assert.False(TestConnection(type, user, password & "x"))
     End Sub
 
     <Fact>
