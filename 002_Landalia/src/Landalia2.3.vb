@@ -58,7 +58,7 @@ Partial Public Class Landalia2
             If New FileInfo(thumbnailfileName).Exists Then
                 ' VideoInfo keeps its own clone, so reassigning myimage below does not change the
                 ' stored preview.
-                Dim myimage As Image = CType(Image.FromFile(thumbnailfileName).Clone, Image)
+                Dim myimage As Image = New Bitmap(Image.FromStream(New MemoryStream(File.ReadAllBytes(thumbnailfileName))))
                 VideoInfo.PreviewImage = CType(myimage.Clone, Image)
 
                 myimage = My.Resources.fleche1
@@ -687,7 +687,7 @@ Partial Public Class Landalia2
                         Library.SharedValue.YoutubeURL = Nothing
                         If videoinfo.UploadSuccess Then
                             If optsettings.EnablePopupNotification Then
-                                Process.Start("http://www.videoportal.example/video.aspx?vidid=" & videoinfo.VideoGuidID)
+                                Library.General.OpenURL("http://www.videoportal.example/video.aspx?vidid=" & videoinfo.VideoGuidID)
                             End If
                             If optsettings.EmailNotification Then
                                 ' Email notification is skipped when UserID is -1.

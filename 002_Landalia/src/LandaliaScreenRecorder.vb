@@ -258,7 +258,7 @@ Public Class LandaliaScreenRecorder
         If MessageBox.Show("Landalia 2.0 Lite version allow you only 30 secondes of recording." & vbCrLf &
                            "If you want unlimited recording time please buy the Landalia 2.0 Pro" & vbCrLf &
                            "Do you want to buy Landalia 2.0 Pro version now ?", "Warning", MessageBoxButtons.YesNo, MessageBoxIcon.Information) = Windows.Forms.DialogResult.Yes Then
-            Process.Start("http://www.videotool.example/Download.aspx")
+            Library.General.OpenURL("http://www.videotool.example/Download.aspx")
         End If
     End Sub
     Private Sub LandaliaScreenRecorder_Shown(sender As Object, e As EventArgs) Handles MyBase.Shown

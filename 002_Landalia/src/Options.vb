@@ -247,7 +247,8 @@ Public Class Options
             Directory.CreateDirectory(txtfolder.Text)
         End If
 
-        ' Disposing the form closes the window. The same path runs when the form is used modally.
+        ' The window is closed before it is disposed, so a modal owner is enabled again.
+        Me.Close()
         Me.Dispose(True)
     End Sub
 

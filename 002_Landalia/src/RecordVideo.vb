@@ -544,9 +544,9 @@ Public Class RecordVideo
         CaptureVideo()
         ToolStripStatusLabelRecordStatus.Text = "Not Recording"
         ToolStripStatusLabelRecordStatus.ForeColor = Color.Black
-        ' The preview graph is already rebuilt here; answering Yes disposes the form, which closes
-        ' it.
+        ' The preview graph is already rebuilt here; answering Yes closes the form, then disposes it.
         If MessageBox.Show("Do you have finish recording?", "Closing window", MessageBoxButtons.YesNo, MessageBoxIcon.Information) = DialogResult.Yes Then
+            Me.Close()
             Me.Dispose(True)
 
         End If
@@ -795,7 +795,7 @@ Public Class RecordVideo
         LandaliaLiteTimer.Stop()
         stoprecording()
         If MessageBox.Show("Landalia 2.0 Lite version allow you only 30 secondes of recording." & vbCrLf & "If you want unlimited recording time please buy the Landalia 2.0 Pro" & vbCrLf & "Do you want to buy Landalia 2.0 Pro version now ?", "Warning", MessageBoxButtons.YesNo, MessageBoxIcon.Information) = DialogResult.Yes Then
-            System.Diagnostics.Process.Start("http://www.videocapture.example/Download.aspx")
+            Library.General.OpenURL("http://www.videocapture.example/Download.aspx")
 
         End If
 

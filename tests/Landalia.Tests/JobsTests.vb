@@ -61,6 +61,8 @@ Public Class JobsTests
                      dialog.Button2.PerformClick()
                  End Sub)
 
+        ' Done closed the dialog, so the main window answers again.
+        Assert.True(main.Enabled)
         Dim after As OptionsInfo = settings.GetOptions()
         Assert.Equal(folder & "\", after.WorkingDirectory)
         Assert.True(Directory.Exists(folder))

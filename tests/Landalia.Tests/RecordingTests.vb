@@ -36,14 +36,6 @@ Public Class RecordingTests
         GetType(Control).GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(control, {EventArgs.Empty})
     End Sub
 
-    Private Shared Sub Pump(milliseconds As Integer)
-        Dim until = Date.Now.AddMilliseconds(milliseconds)
-        While Date.Now < until
-            Application.DoEvents()
-            Threading.Thread.Sleep(20)
-        End While
-    End Sub
-
     ''' <summary>Runs the steps one per tick, every interval, while a dialog is open.</summary>
     Private Shared Sub Steps(interval As Integer, ParamArray actions As Action())
         Dim timer As New Timer With {.Interval = interval}
@@ -65,6 +57,7 @@ Public Class RecordingTests
     <Fact>
     Public Sub WebcamRecordingIsAddedToTheMainWindow()
         Dim recorder As RecordVideo = Nothing
+        Dim stillOpen As Boolean
         Steps(2000,
               Sub()
                   recorder = Application.OpenForms.OfType(Of RecordVideo)().Single()
@@ -76,12 +69,15 @@ Public Class RecordingTests
                   recorder.ToolStripStopRecordingBtn.PerformClick()
               End Sub,
               Sub()
-                  ' Under Mono the disposed dialog stays on screen until it is closed.
-                  If Not recorder.IsDisposed Then recorder.Close()
+                  ' Answered Yes, the recorder has closed; one still open is closed here, and the test fails.
+                  stillOpen = Not recorder.IsDisposed
+                  If stillOpen Then recorder.Close()
               End Sub)
 
         Click(main.LandaliaStartMyWebcam)
 
+        Assert.False(stillOpen)
+        Assert.True(main.Enabled)
         AssertAdded("WebcamRecording.avi")
     End Sub
 

@@ -70,6 +70,51 @@ Public Class SitesTests
         Assert.False(TestConnection(type, user, password & "x"))
     End Sub
 
+    ''' <summary>
+    ''' Vimeo is linked as a user links it: its authorisation page goes to the browser, the account allows
+    ''' Landalia there, and the PIN that page then shows is typed into the program.
+    ''' </summary>
+    <Fact>
+    Public Sub VimeoAccountIsLinkedWithThePinOfItsAuthorisationPage()
+        Dim pages As String = RecordPagesOpened()
+        Dim account As String = Guid.NewGuid.ToString
+        Dim started As Date = Date.Now
+        Dim answered As Boolean
+        Dim answer As New Timer With {.Interval = 300}
+        AddHandler answer.Tick,
+            Sub()
+                For Each open As Form In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal).ToList()
+                    Dim pin As TextBox = open.Controls.OfType(Of TextBox)().FirstOrDefault()
+                    If pin Is Nothing OrElse answered Then
+                        open.Close()
+                    ElseIf File.Exists(pages) OrElse Date.Now > started.AddSeconds(20) Then
+                        answered = True
+                        If File.Exists(pages) Then
+                            Using web As New Net.WebClient
+                                web.Headers(Net.HttpRequestHeader.ContentType) = "application/x-www-form-urlencoded"
+                                pin.Text = Regex.Match(web.UploadString(File.ReadAllLines(pages).Last(), "username=vmuser&password=vmpass123"), "id=""pin"">(\d+)<").Groups(1).Value
+                            End Using
+                        End If
+                        open.Controls.OfType(Of Button)().First(Function(b) b.Text = "OK").PerformClick()
+                    End If
+                Next
+            End Sub
+        Using form As New AddEditAccounts With {.AddNew = True, .serverguid = account}
+            form.Show()
+            Dim sites As ComboBox = Find(Of ComboBox)(form, "technolist")
+            sites.SelectedItem = sites.Items.Cast(Of Web.UI.WebControls.ListItem)().Single(Function(i) i.Value = "1003")
+            answer.Start()
+            Find(Of Button)(form, "save").PerformClick()
+            answer.Stop()
+        End Using
+
+        Dim saved As ServerInfo = settings.GetServer(account)
+        settings.DeleteServer(account)
+        Assert.StartsWith("https://vimeo.com/oauth/authorize?", PagesOpened(pages).Single())
+        Assert.Equal("vm8d2f4b6a1c9e3757", saved.UserName)
+        Assert.Equal("vmsecret5a1e9c3d7b2f", saved.Password)
+    End Sub
+
     <Fact>
     Public Sub BroadcastStoresTheVideoOnDailymotionViddlerAndBlip()
         Dim options As OptionsInfo = settings.GetOptions()

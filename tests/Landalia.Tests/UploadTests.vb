@@ -32,8 +32,8 @@ Public Class UploadTests
         settings.SaveConfigPath(New ConfigInfo With {.Path = Environment.CurrentDirectory})
         settings.SaveUser(New UserInfo With {.FirstName = "1111111111111"})
         Dim options As OptionsInfo = settings.GetOptions()
+        ' The pop-up notification stays on, as it starts.
         options.WorkingDirectory = folder & "\"
-        options.EnablePopupNotification = False
         options.EnableVideoArchives = False
         options.YoutubeExpress = False
         settings.SaveOptions(options)
@@ -51,6 +51,7 @@ Public Class UploadTests
         Dim clip As String = Path.Combine(folder, "clip.avi")
         Process.Start(New ProcessStartInfo("/usr/bin/ffmpeg", "-v error -y -f lavfi -i testsrc=size=320x240:rate=25:duration=3 -f lavfi -i sine=duration=3 " & clip) With {.UseShellExecute = False}).WaitForExit()
         Dim title As String = "Upload test " & Guid.NewGuid.ToString("N").Substring(0, 8)
+        Dim pages As String = RecordPagesOpened()
 
         Try
             main.Show()
@@ -81,5 +82,8 @@ Public Class UploadTests
         ' Facebook gets the YouTube page, Twitter the title and the Blip page.
         Assert.Contains(Records("feed"), Function(r) r("link").StartsWith(youtubePage) AndAlso r("message") = title)
         Assert.Contains(Records("tweets"), Function(r) r("status").StartsWith(title & " http://blip.tv/"))
+        ' The pop-up notification hands the video's portal page to the browser, and no error window shows.
+        Assert.Contains(PagesOpened(pages), Function(page) page.StartsWith("http://www.videoportal.example/video.aspx?vidid="))
+        Assert.Empty(Application.OpenForms.OfType(Of ErrorMessage)())
     End Sub
 End Class

@@ -66,7 +66,8 @@ Public Class VideoTests
     <Fact>
     Public Sub AddVideoReadsSizeAndDurationAndNothingFromOtherFiles()
         ' H.264 in MP4: today's report tags the codec "(avc1 / 0x31637661)", which must not pass for the size.
-        Dim clip As New AddVideo(MakeClip("probe.mp4", "320x240", 3))
+        Dim probe As String = MakeClip("probe.mp4", "320x240", 3)
+        Dim clip As New AddVideo(probe)
         Assert.Equal("320x240", clip.frame_size)
         Assert.Equal("00:00:03", clip.duration)
         Assert.Equal("25", clip.fps)
@@ -75,6 +76,21 @@ Public Class VideoTests
         Dim text = Path.Combine(folder, "notes.txt")
         File.WriteAllText(text, "not a video")
         Assert.Equal("", New AddVideo(text).frame_size)
+
+        ' Dropped on the main window, the clip's frame becomes the preview, and ffmpeg does not write it again.
+        Global.Landalia.My.MyProject.Forms.Landalia2 = Nothing
+        Dim main As Landalia2 = Global.Landalia.My.MyProject.Forms.Landalia2
+        main.Show()
+        Dim drop As New DragEventArgs(New DataObject(DataFormats.FileDrop, New String() {probe}), 0, 0, 0, DragDropEffects.Move, DragDropEffects.Move)
+        GetType(Control).GetMethod("OnDragDrop", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(main, {drop})
+        Pump(2500)
+        Dim preview As String = settings.GetConfigPath() & "temp_preview.jpg"
+        File.Delete(preview)
+        Pump(4500)
+        Dim shown As Drawing.Image = main.PreviewPicture.Image
+        main.Close()
+        Assert.Equal(New Drawing.Size(320, 240), shown.Size)
+        Assert.False(File.Exists(preview))
     End Sub
 
     <Fact>

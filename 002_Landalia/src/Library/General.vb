@@ -123,6 +123,17 @@ Public Class General
 
         End Try
     End Sub
+    ''' <summary>
+    ''' Opens a web address in the browser. Where starting the address fails, as under Mono, it is
+    ''' handed to xdg-open.
+    ''' </summary>
+    Public Shared Sub OpenURL(ByVal url As String)
+        Try
+            Process.Start(url)
+        Catch ex As System.ComponentModel.Win32Exception
+            Process.Start(New ProcessStartInfo("xdg-open", url) With {.UseShellExecute = False})
+        End Try
+    End Sub
     Public Shared Sub LogWarning(ByVal sMessage As String, ByVal from As LogFrom)
         Try
             If EventLog.SourceExists(from.ToString) = False Then

@@ -22,7 +22,7 @@ Public Class TwitterUpdate
             RequestTokenSecret = OAuth.ReadValue(body, "oauth_token_secret")
             If RequestToken = Nothing Then Return ""
 
-            Process.Start("https://api.twitter.com/oauth/authorize?oauth_token=" & OAuth.Encode(RequestToken))
+            Library.General.OpenURL("https://api.twitter.com/oauth/authorize?oauth_token=" & OAuth.Encode(RequestToken))
         Catch ex As Exception
             Library.General.LogError(ex.ToString, Library.General.LogFrom.LandaliaLibrary)
         End Try
