@@ -533,6 +533,7 @@ Partial Public Class Landalia2
             VideoInfo.VideoEnd = p.[end]
             VideoInfo.Duration = p.[end] - p.start
         End If
+        p.Dispose()
 
     End Sub
 

@@ -139,6 +139,7 @@ Partial Public Class Landalia2
     Private Sub StartFeebBack()
         Dim feedback As New Feedback(False, "")
         feedback.ShowDialog()
+        feedback.Dispose()
     End Sub
     Private Sub ExitToolStripMenuItem_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExitToolStripMenuItem.Click
         Close()

@@ -575,6 +575,7 @@ Partial Public Class Landalia2
                         If resultt = Windows.Forms.DialogResult.Yes Then
                             Dim loginform As New LoginFacebook
                             loginform.ShowDialog()
+                            loginform.Dispose()
                         End If
 
                     Else
@@ -586,6 +587,7 @@ Partial Public Class Landalia2
                             VideoInfo.ServerGuidList = "00000000-0000-0000-0000-222222222222"
                             StartSendingProcess()
                         End If
+                        emaildialog.Dispose()
 
                     End If
 
@@ -597,6 +599,7 @@ Partial Public Class Landalia2
                         If result = Windows.Forms.DialogResult.Yes Then
                             Dim loginform As New LoginFacebook
                             loginform.ShowDialog()
+                            loginform.Dispose()
                         End If
 
                     Else
@@ -699,6 +702,7 @@ Partial Public Class Landalia2
         root2 = Me
         dd.Parent = root2.MdiParent
         dd.ShowDialog()
+        LoadServers()
     End Sub
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         Dim root2 As New Form
@@ -707,6 +711,7 @@ Partial Public Class Landalia2
         root2 = Me
         dd.Parent = root2.MdiParent
         dd.ShowDialog()
+        LoadServers()
     End Sub
 
     Private Sub PictureBox3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox3.Click

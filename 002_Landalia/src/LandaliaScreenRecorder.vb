@@ -154,6 +154,7 @@ Public Class LandaliaScreenRecorder
                                                "Would you like to gise us feedback now ?", "Screen Recorder error", MessageBoxButtons.YesNo, MessageBoxIcon.Error) = Windows.Forms.DialogResult.Yes Then
                                 Dim feed As Feedback = New Feedback(True, "Screen Recorder")
                                 feed.ShowDialog()
+                                feed.Dispose()
                             End If
                         End Try
                     End Try

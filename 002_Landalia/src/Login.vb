@@ -23,6 +23,7 @@ Public Class Login
             Me.DialogResult = Windows.Forms.DialogResult.OK
             Me.Close()
         End If
+        registerForm.Dispose()
     End Sub
 
 #Region "show login"

@@ -4,6 +4,7 @@ Public Class LoginFacebook
         If registerForm.ShowDialog() = Windows.Forms.DialogResult.OK Then
             Me.Close()
         End If
+        registerForm.Dispose()
 
     End Sub
 
@@ -104,6 +105,7 @@ Public Class LoginFacebook
         If log.ShowDialog() = Windows.Forms.DialogResult.OK Then
             Me.Close()
         End If
+        log.Dispose()
     End Sub
 
 #Region "show login"

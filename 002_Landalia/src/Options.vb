@@ -384,6 +384,7 @@ Public Class Options
         If (addedit.ShowDialog() = DialogResult.OK) Then
             LoadServers()
         End If
+        addedit.Dispose()
         Me.Button2.Enabled = True
     End Sub
 
@@ -436,6 +437,7 @@ Public Class Options
         If (addedit.ShowDialog() = DialogResult.OK) Then
             LoadServers()
         End If
+        addedit.Dispose()
         Me.Button2.Enabled = True
     End Sub
 

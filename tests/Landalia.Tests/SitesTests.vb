@@ -16,6 +16,8 @@ Public Class SitesTests
         Directory.CreateDirectory(folder)
         SharedValue.UserID = -1
         SharedValue.UserCancel = False
+        ' As the main window leaves it on closing: an earlier partner account test set it to 2000.
+        SharedValue.ServerType = -1
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -113,6 +115,61 @@ Public Class SitesTests
         Assert.StartsWith("https://vimeo.com/oauth/authorize?", PagesOpened(pages).Single())
         Assert.Equal("vm8d2f4b6a1c9e3757", saved.UserName)
         Assert.Equal("vmsecret5a1e9c3d7b2f", saved.Password)
+    End Sub
+
+    ''' <summary>
+    ''' An account added as a new user adds it: the main window's "Add Accounts" opens the add dialog, which
+    ''' refuses a wrong password with a message box and saves with the right one, and Done closes the options.
+    ''' The account is then a destination, and the add dialog, which owns that box, is disposed once closed: the
+    ''' closed dialogs, collected and finalized, leave the program running.
+    ''' </summary>
+    <Fact>
+    Public Sub AccountAddedWithAddAccountsIsADestinationAndItsDialogsAreFinalizedSafely()
+        Dim name As String = "Test Viddler " & Guid.NewGuid.ToString("N").Substring(0, 8)
+        Dim added As AddEditAccounts = Nothing
+        Dim driver As New Timer With {.Interval = 300}
+        AddHandler driver.Tick,
+            Sub()
+                Dim open As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Modal AndAlso f.Visible)
+                If TypeOf open Is AddEditAccounts AndAlso added Is Nothing Then
+                    Dim dialog = CType(open, AddEditAccounts)
+                    added = dialog
+                    dialog.technolist.SelectedItem = dialog.technolist.Items.Cast(Of Web.UI.WebControls.ListItem)().Single(Function(i) i.Value = "1005")
+                    dialog.txtaccountname.Text = name
+                    dialog.txtusername.Text = "vduser"
+                    dialog.txtpassword.Text = "vdpass123x"
+                    dialog.save.PerformClick()
+                    dialog.txtpassword.Text = "vdpass123"
+                    dialog.save.PerformClick()
+                ElseIf TypeOf open Is Options AndAlso added IsNot Nothing Then
+                    CType(open, Options).Button2.PerformClick()
+                End If
+            End Sub
+        Global.Landalia.My.MyProject.Forms.Landalia2 = Nothing
+        Dim main As Landalia2 = Global.Landalia.My.MyProject.Forms.Landalia2
+        Dim listed, disposed As Boolean
+        Try
+            main.Show()
+            Application.DoEvents()
+            driver.Start()
+            Answering(Sub() main.Button1.PerformClick())
+            driver.Stop()
+            listed = Find(Of ListView)(main, "ListViewDestinations").Items.Cast(Of ListViewItem)().Any(Function(item) item.SubItems(1).Text = name)
+            disposed = added.IsDisposed
+            added = Nothing
+            For round As Integer = 1 To 3
+                GC.Collect()
+                GC.WaitForPendingFinalizers()
+            Next
+        Finally
+            main.Hide()
+            For Each account As ServerInfo In settings.GetServers().Where(Function(s) s.ServerName = name)
+                settings.DeleteServer(account.ServerGuid.ToString)
+            Next
+        End Try
+
+        Assert.True(listed)
+        Assert.True(disposed)
     End Sub
 
     <Fact>

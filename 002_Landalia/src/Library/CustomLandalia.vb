@@ -74,9 +74,11 @@ Namespace Library
                 Case 1001
                     Dim form As New Login
                     form.ShowDialog()
+                    form.Dispose()
                 Case Else
                     Dim form As New LoginFacebook
                     form.ShowDialog()
+                    form.Dispose()
             End Select
 
         End Sub
