@@ -96,9 +96,9 @@ Public Class AddEditAccounts
         ' before Save, in add mode as well as edit mode.
         nws.ServerGuid = New Guid(Me.serverguid)
 
-        ' SharedValue.ServerType is set to 2000 only in the 2000 branch of TestConnection, which
-        ' runs just above.
-        If SharedValue.ServerType = 2000 Then
+        ' The partner fields come from APPInfo, which the 2000 branch of TestConnection, run just
+        ' above, fills.
+        If nws.ServerType = 2000 Then
             name = APPInfo.APPName
             If txtaccountname.Text <> Nothing Then
                 name = txtaccountname.Text
@@ -152,6 +152,7 @@ Public Class AddEditAccounts
                     datat.Dispose()
                     connectioncorrect = True
                 Else
+                    datat.Dispose()
                     connectioncorrect = False
                 End If
 
@@ -197,11 +198,10 @@ Public Class AddEditAccounts
                 ' The resource name depends on the product name; renaming the product makes the
                 ' lookup fail.
                 Dim stream As System.IO.Stream = System.Reflection.Assembly.GetExecutingAssembly().GetManifestResourceStream(My.Application.Info.ProductName & ".landalia.mp4")
-                Dim reader As New System.IO.StreamReader(stream)
-                Dim writer As New System.IO.StreamWriter(path)
-                writer.Write(reader.ReadToEnd)
+                Dim writer As New System.IO.FileStream(path, System.IO.FileMode.Create)
+                stream.CopyTo(writer)
                 writer.Close()
-                reader.Close()
+                stream.Close()
 
                 Dim bliptv As New UploadLibrary.BlipUpload
                 connectioncorrect = bliptv.VerifyUser(server.UserName, server.Password, path)

@@ -138,9 +138,10 @@ Class AddVideo
             si.UseShellExecute = False
             si.CreateNoWindow = True
             si.WindowStyle = ProcessWindowStyle.Hidden
-            Dim ffmpeg As Process = System.Diagnostics.Process.Start(si)
-            Dim ffmpeg_out As System.IO.StreamReader = ffmpeg.StandardError
-            Return ffmpeg_out.ReadToEnd
+            Using ffmpeg As Process = System.Diagnostics.Process.Start(si)
+                Dim ffmpeg_out As System.IO.StreamReader = ffmpeg.StandardError
+                Return ffmpeg_out.ReadToEnd
+            End Using
         Catch ex As Exception
             Return ""
         End Try

@@ -71,6 +71,7 @@ Public MustInherit Class DrawingArea
         Dim bounds As New Rectangle(position, size)
 
         graphics.DrawString(text, drawFont, color, bounds)
+        drawFont.Dispose()
     End Sub
 
     Protected MustOverride Sub OnDraw()

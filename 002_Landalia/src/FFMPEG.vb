@@ -204,7 +204,7 @@ Public Class FFMPEG
                     If r.Success Then
                         pLoop = Single.Parse(r.Groups(1).Value) * 3600
                         pLoop += Single.Parse(r.Groups(2).Value) * 60
-                        pLoop += Single.Parse(r.Groups(3).Value)
+                        pLoop += Single.Parse(r.Groups(3).Value, Globalization.CultureInfo.InvariantCulture)
                     End If
                 Else
 
@@ -214,7 +214,7 @@ Public Class FFMPEG
                         Dim time As Single = 0
                         If isError Then
                         Else
-                            time = Single.Parse(m.Groups(1).Value)
+                            time = Single.Parse(m.Groups(1).Value, Globalization.CultureInfo.InvariantCulture)
                         End If
 
                         ' Gives a fraction of the input duration. time=45.25 against 90.5 gives
@@ -274,7 +274,7 @@ Public Class FFMPEG
                     If rr.Success Then
                         pLoop = Single.Parse(rr.Groups(1).Value) * 3600
                         pLoop += Single.Parse(rr.Groups(2).Value) * 60
-                        pLoop += Single.Parse(rr.Groups(3).Value)
+                        pLoop += Single.Parse(rr.Groups(3).Value, Globalization.CultureInfo.InvariantCulture)
                     End If
                 Else
                     Dim tt As New Regex("time=([0-9.]+) ")
@@ -284,7 +284,7 @@ Public Class FFMPEG
                         Dim time As Single = 0
                         If isError Then
                         Else
-                            time = Single.Parse(mm.Groups(1).Value)
+                            time = Single.Parse(mm.Groups(1).Value, Globalization.CultureInfo.InvariantCulture)
                         End If
 
                         Dim percent As Single = time / pLoop
@@ -381,7 +381,7 @@ Public Class FFMPEG
                         Try
                             pLoop = Single.Parse(r.Groups(1).Value) * 3600
                             pLoop += Single.Parse(r.Groups(2).Value) * 60
-                            pLoop += Single.Parse(r.Groups(3).Value)
+                            pLoop += Single.Parse(r.Groups(3).Value, Globalization.CultureInfo.InvariantCulture)
                         Catch ex As Exception
 
                         End Try
@@ -400,7 +400,7 @@ Public Class FFMPEG
                             Dim time As Single = 0
                             If isError Then
                             Else
-                                time = Single.Parse(m.Groups(1).Value)
+                                time = Single.Parse(m.Groups(1).Value, Globalization.CultureInfo.InvariantCulture)
                             End If
 
                             Dim percent As Single = time / pLoop
@@ -653,7 +653,8 @@ Public Class FFMPEG
                 vigleoserver.UploadThumbToArchiveServer(Me.GetThumbNailVideoInfo)
             End If
         Catch ex As Exception
-            Throw New ApplicationException("Code : 103")
+            ' This runs on its own thread, where a thrown exception would end the program.
+            General.LogError("Code : 103 " & ex.ToString, General.LogFrom.LandaliaVideoServices)
         End Try
     End Sub
 

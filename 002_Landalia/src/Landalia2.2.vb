@@ -25,7 +25,7 @@ Partial Public Class Landalia2
 
     End Sub
     Private Sub Landalia2_DragEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles Me.DragEnter
-        e.Effect = DragDropEffects.Move
+        If e.Data.GetDataPresent(DataFormats.FileDrop) Then e.Effect = DragDropEffects.Move
 
     End Sub
     ''' <summary>
@@ -124,6 +124,7 @@ Partial Public Class Landalia2
         ' which is clipped to the panel.
         Dim brush As New LinearGradientBrush(New Point(0, 0), New Point(0, Me.Height), Color.FromArgb(51, 51, 51), Color.FromArgb(53, 53, 53))
         g.FillRectangle(brush, Me.ClientRectangle)
+        brush.Dispose()
     End Sub
     ''' <summary>
     ''' This function is used for some color in the interface
@@ -133,6 +134,7 @@ Partial Public Class Landalia2
         Dim g As Graphics = e.Graphics
         Dim brush As New LinearGradientBrush(New Point(0, 0), New Point(0, Me.Height), Color.FromArgb(51, 51, 51), Color.FromArgb(53, 53, 53))
         g.FillRectangle(brush, Me.ClientRectangle)
+        brush.Dispose()
     End Sub
     ''' <summary>
     ''' Get the duration in second from a h:m:s time
@@ -185,21 +187,21 @@ Partial Public Class Landalia2
                         .InputVideoPath = finfo.DirectoryName & "\"
                     End If
 
-                    .OutputVideoName = finfo.Name.Replace(finfo.Extension, ".mp4")
+                    .OutputVideoName = Path.GetFileNameWithoutExtension(finfo.Name) & ".mp4"
                     .OutputVideoPath = OptionInfo.WorkingDirectory
 
                     .UserID = SharedValue.UserID
                     .UserName = SharedValue.LandaliaUserName
 
                     .VideoBitRate = dic.bitrate
-                    .VideoDescription = finfo.Name.Replace(finfo.Extension, "")
+                    .VideoDescription = Path.GetFileNameWithoutExtension(finfo.Name)
 
                     ' For example, "my clip.avi" gives the keywords "my,clip".
-                    .VideoKeywords = finfo.Name.Replace(finfo.Extension, "").Replace(" ", ",")
+                    .VideoKeywords = Path.GetFileNameWithoutExtension(finfo.Name).Replace(" ", ",")
                     .VideoStart = 0
                     .VideoGuidID = Guid.NewGuid.ToString
 
-                    .VideoTitle = finfo.Name.Replace(finfo.Extension, "")
+                    .VideoTitle = Path.GetFileNameWithoutExtension(finfo.Name)
 
                     ' The thumbnail is built on a worker thread while the panels are switched on
                     ' here.
@@ -248,7 +250,7 @@ Partial Public Class Landalia2
                 Return FormatNumber((fileinfo.Length / 1024), 0) & " KB"
             End If
         Else
-            Return FormatNumber((fileinfo.Length), 0) & " KO"
+            Return FormatNumber((fileinfo.Length), 0) & " bytes"
         End If
     End Function
     ''' <summary>

@@ -53,6 +53,7 @@ Partial Public Class Landalia2
             ' This blocks the UI thread until ffmpeg exits, which is needed before the output file
             ' is checked.
             process.WaitForExit()
+            process.Dispose()
 
             Dim settingsinfo As New Settings
             If New FileInfo(thumbnailfileName).Exists Then

@@ -389,6 +389,7 @@ Partial Public Class Landalia2
         ' same 51 to 53 grey ramp.
         Dim fillRect As LinearGradientBrush = New LinearGradientBrush(New Point(0, 0), New Point(0, Me.Height), Color.FromArgb(51, 51, 51), Color.FromArgb(53, 53, 53))
         g.FillRectangle(fillRect, Me.ClientRectangle)
+        fillRect.Dispose()
 
     End Sub
 
@@ -470,6 +471,7 @@ Partial Public Class Landalia2
 
         Dim g As Graphics = Me.CreateGraphics()
         Dim size As SizeF = g.MeasureString(vig.LabelText, New Font("Tahoma", 10))
+        g.Dispose()
 
         ' The label is the text width plus 20 and is right-aligned so it ends at x = 760; for text
         ' 200 px wide, Width is 220 and x is 560.
@@ -685,6 +687,7 @@ Partial Public Class Landalia2
         Dim g As Graphics = e.Graphics
         Dim fillRect As LinearGradientBrush = New LinearGradientBrush(New Point(0, 0), New Point(0, Me.Height), Color.FromArgb(51, 51, 51), Color.FromArgb(53, 53, 53))
         g.FillRectangle(fillRect, Me.ClientRectangle)
+        fillRect.Dispose()
 
     End Sub
     Private Sub WelcomPanel_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles WelcomPanel.Paint
@@ -692,6 +695,7 @@ Partial Public Class Landalia2
         Dim g As Graphics = e.Graphics
         Dim fillRect As LinearGradientBrush = New LinearGradientBrush(New Point(0, 0), New Point(0, Me.Height), Color.FromArgb(51, 51, 51), Color.FromArgb(53, 53, 53))
         g.FillRectangle(fillRect, Me.ClientRectangle)
+        fillRect.Dispose()
 
     End Sub
 

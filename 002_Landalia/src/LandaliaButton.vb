@@ -36,6 +36,9 @@ Class LandaliaButton
 
 
             Me.DrawText(_text, "Tahoma", SizeF, FontStyle.Regular, mybrush, position)
+            g.Dispose()
+            mySizeF.Dispose()
+            mybrush.Dispose()
         Else
 
             Dim width As Integer = _image.Size.Width
@@ -52,6 +55,9 @@ Class LandaliaButton
             Dim mybrush As System.Drawing.Brush = New SolidBrush(Color.Black)
 
             Me.DrawText(_text, "Tahoma", SizeF, FontStyle.Regular, mybrush, position)
+            g.Dispose()
+            mySizeF.Dispose()
+            mybrush.Dispose()
         End If
     End Sub
     Property MyText As String

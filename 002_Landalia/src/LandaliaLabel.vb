@@ -24,6 +24,9 @@ Public Class LandaliaLabel
                 Dim mybrush As System.Drawing.Brush = New SolidBrush(System.Drawing.SystemColors.ControlDarkDark)
 
                 DrawText(_mytext, "Tahoma", SizeF, FontStyle.Regular, mybrush, position)
+                g.Dispose()
+                mySizeF.Dispose()
+                mybrush.Dispose()
             Else
 
                 Dim g As Graphics = Me.CreateGraphics()
@@ -35,6 +38,9 @@ Public Class LandaliaLabel
                 Dim mybrush As System.Drawing.Brush = New SolidBrush(System.Drawing.SystemColors.ControlDarkDark)
 
                 DrawText(_mytext, "Tahoma", SizeF, FontStyle.Bold, mybrush, position)
+                g.Dispose()
+                mySizeF.Dispose()
+                mybrush.Dispose()
             End If
 
         Else
@@ -50,6 +56,9 @@ Public Class LandaliaLabel
                 Dim mybrush As System.Drawing.Brush = New SolidBrush(System.Drawing.SystemColors.ControlDarkDark)
 
                 DrawText(_mytext, "Tahoma", SizeF, FontStyle.Regular, mybrush, position)
+                g.Dispose()
+                mySizeF.Dispose()
+                mybrush.Dispose()
 
             Else
                 Dim g As Graphics = Me.CreateGraphics()
@@ -63,6 +72,9 @@ Public Class LandaliaLabel
                 Dim mybrush As System.Drawing.Brush = New SolidBrush(System.Drawing.SystemColors.ControlDarkDark)
 
                 DrawText(_mytext, "Tahoma", SizeF, FontStyle.Bold, mybrush, position)
+                g.Dispose()
+                mySizeF.Dispose()
+                mybrush.Dispose()
             End If
 
         End If

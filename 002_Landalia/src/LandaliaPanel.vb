@@ -16,5 +16,8 @@ Class LandaliaPanel
         Dim mybrush As System.Drawing.Brush = New SolidBrush(System.Drawing.SystemColors.ControlDarkDark)
 
         DrawText("", "Tahoma", SizeF, FontStyle.Regular, mybrush, position)
+        g.Dispose()
+        mySizeF.Dispose()
+        mybrush.Dispose()
     End Sub
 End Class

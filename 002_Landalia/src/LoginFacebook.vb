@@ -40,13 +40,18 @@ Public Class LoginFacebook
         Dim setting As New Library.Software.Settings
         server = setting.GetServer(selectedServer.Value)
 
-        ' The stored password of the selected entry is passed to the client as its access token.
-        Dim client As New Facebook.FacebookClient(server.Password)
-        Dim result As Object = DirectCast(client.Get("me"), IDictionary(Of String, Object))
-        ' A missing field throws here, and nothing in this form catches it.
-        Dim prenom As String = result("first_name")
-        Dim nom As String = result("last_name")
-        Dim email As String = result("email")
+        Dim prenom, nom, email As String
+        Try
+            ' The stored password of the selected entry is passed to the client as its access token.
+            Dim client As New Facebook.FacebookClient(server.Password)
+            Dim result As Object = DirectCast(client.Get("me"), IDictionary(Of String, Object))
+            ' A missing field or a refused token fails the login.
+            prenom = result("first_name")
+            nom = result("last_name")
+            email = result("email")
+        Catch ex As Exception
+            Return False
+        End Try
         Dim ret As Boolean
         ret = Library.LandaliaFunction.RegisterNewUser(email, prenom, nom, "none", True)
 
@@ -113,6 +118,7 @@ Public Class LoginFacebook
         vig.LabelText = "Welcome " + Library.SharedValue.DisplayName + " you are connected"
         Dim gra As Graphics = Me.CreateGraphics()
         Dim textSize As SizeF = gra.MeasureString(vig.LabelText, New Font("Tahoma", 10))
+        gra.Dispose()
         vig.Width = textSize.Width + 20
         ' The right edge always lands at 780. For a 200-pixel text, x = 660 - 200 + 100 = 560 and
         ' the width is 220, so it ends at 780.

@@ -201,8 +201,8 @@ Public Class Options
             newoptions.EnablePopupNotification = cbpopup.Checked
 
             newoptions.InputAudioVolume = volume.Value
-            newoptions.AudioCompression = CStr(cbaudiocompression.SelectedItem)
-            newoptions.VideoCompression = CStr(cbvideocompression.SelectedItem)
+            newoptions.AudioCompression = If(cbaudiocompression.Items.Count = 0, OptionInfo.AudioCompression, CStr(cbaudiocompression.SelectedItem))
+            newoptions.VideoCompression = If(cbvideocompression.Items.Count = 0, OptionInfo.VideoCompression, CStr(cbvideocompression.SelectedItem))
 
             ' When no video devices were listed, because none were found or loading failed, the
             ' previously stored device is kept instead of being cleared.
@@ -462,7 +462,7 @@ Public Class Options
 
     ''' <summary>
     ''' Any exception ends loading silently, which can leave later combos empty or unselected. Save
-    ''' copes with empty device lists by keeping the stored values.
+    ''' copes with empty device and codec lists by keeping the stored values.
     ''' </summary>
     Private Sub LoadVideoAndAudioOptions()
         Try
@@ -498,7 +498,7 @@ Public Class Options
             selectdefault = False
             cbaudiocompression.Items.Clear()
             ' The loop runs from 0 to Count inclusive. Names that come back Nothing or empty are
-            ' skipped, but the counter still advances for every index tried.
+            ' skipped, and the counter advances only for the names added, so it stays the combo index.
             For audiocompression As Integer = 0 To AxScreen2Video1.AudioCompressors.Count
                 Dim audiocompressorname As String = AxScreen2Video1.AudioCompressors.FindAudioCompressorName(audiocompression)
                 If Not (audiocompressorname = Nothing) Then
@@ -514,8 +514,8 @@ Public Class Options
                     If (audiocompressorname = "PCM") Then
                         MSPCMCompressioncounter = audiocompressioncounter
                     End If
+                    audiocompressioncounter += 1
                 End If
-                audiocompressioncounter += 1
             Next
 
             If selectdefault = False Then
@@ -542,8 +542,8 @@ Public Class Options
                     If (videocompressorname = "Microsoft Video 1") Then
                         MSPCMCompressioncounter = audiocompressioncounter
                     End If
+                    audiocompressioncounter += 1
                 End If
-                audiocompressioncounter += 1
             Next
 
             If selectdefault = False Then

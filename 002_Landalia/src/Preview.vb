@@ -44,8 +44,8 @@ Public Class Preview
             Dim gen As New General
             lbltotalendtime.Text = gen.MiliSecondsToTime((endtime - starttime) * 1000)
             totalduration.Text = lbltotalendtime.Text
-            lblendtime.Text = gen.MiliSecondsToTime(rangeBar1.RangeMaximum * 1000)
-            lblstarttime.Text = gen.MiliSecondsToTime(rangeBar1.RangeMinimum * 1000)
+            lblendtime.Text = gen.MiliSecondsToTime(endtime * 1000)
+            lblstarttime.Text = gen.MiliSecondsToTime(starttime * 1000)
             TrackBar2.Value = AxWindowsMediaPlayer1.settings.volume
             ' Set the total before the range so an end time above the designer total of 100 is not
             ' applied while that old limit still stands.
@@ -53,7 +53,7 @@ Public Class Preview
             rangeBar1.RangeMaximum = endtime
             rangeBar1.RangeMinimum = starttime
             strendtime = endtime
-            TrackBar1.Maximum = endtime
+            TrackBar1.Maximum = duration
             ' cur_min and cur_max hold the last ends handled, so RangeChanging seeks only for the
             ' end that actually moved.
             cur_max = endtime

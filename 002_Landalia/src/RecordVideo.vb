@@ -100,7 +100,8 @@ Public Class RecordVideo
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim setting As New Library.Software.Settings
         Dim info As OptionsInfo = setting.GetOptions()
-        ' The file name is picked here, once per form load, from the files already in the folder.
+        ' The file name is picked here, from the files already in the folder, and again at each
+        ' recording start.
         VideoPath = GetVideoPath(info.WorkingDirectory)
         recordOn = False
         ' InitializeComponent runs in Load rather than in the constructor, so the combo boxes
@@ -303,7 +304,9 @@ Public Class RecordVideo
 
         Dim mt As New AMMediaType
         Dim ptrStruct As IntPtr
-        Dim cc As Byte = Nothing
+        Dim count, size As Integer
+        ismc.GetNumberOfCapabilities(count, size)
+        Dim cc(size) As Byte
         Dim da As Integer
         Dim pArry = GCHandle.Alloc(cc, GCHandleType.Pinned)
 
@@ -357,7 +360,7 @@ Public Class RecordVideo
 #End Region
 
 #Region "Listening Window Messages"
-    Protected Sub WndProc(ByRef m As System.Windows.Forms.Message)
+    Protected Overrides Sub WndProc(ByRef m As System.Windows.Forms.Message)
         Select Case m.Msg
             'This is messege that is giving the directshow to listen for this window's message.'
 
@@ -458,9 +461,9 @@ Public Class RecordVideo
    
 
     Private Sub Form1_Resize1(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
-        If (Me.WindowState = FormWindowState.Minimized) Then
-            ' Minimizing stops the graph and restoring runs it again, whether or not a recording
-            ' is in progress.
+        If (Me.WindowState = FormWindowState.Minimized) And Not recordOn Then
+            ' Minimizing stops the preview graph and restoring runs it again; a recording goes on,
+            ' as its file would be written afresh.
             ChangePreviewState(False)
         End If
         If (Me.WindowState = FormWindowState.Normal) Then
@@ -519,6 +522,7 @@ Public Class RecordVideo
         ToolStripStopRecordingBtn.Enabled = True
 
         closeinterfaces()
+        VideoPath = GetFileName(VideoPath.Substring(0, VideoPath.LastIndexOf("\") + 1))
         recordOn = True
         CaptureVideo()
         ToolStripStatusLabelRecordStatus.Text = "RECORDING"
@@ -616,7 +620,7 @@ Public Class RecordVideo
         Next
 
         'Now set the combobox2 selected index to 0
-        ToolStripComboBox2.SelectedIndex = 0
+        If ToolStripComboBox2.Items.Count > 0 Then ToolStripComboBox2.SelectedIndex = 0
 
         loaded = True
 
@@ -658,7 +662,7 @@ Public Class RecordVideo
             For index As Integer = 0 To iCount - 1
                 Dim mt As New DirectShowLib.AMMediaType
                 Dim ptrStruct As IntPtr
-                Dim cc As Byte = Nothing
+                Dim cc(iSize) As Byte
                 Dim pArry = GCHandle.Alloc(cc, GCHandleType.Pinned)
                 ptrStruct = pArry.AddrOfPinnedObject
 

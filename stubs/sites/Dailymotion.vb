@@ -34,9 +34,9 @@ Public Class Dailymotion
         End If
         If req.Method = "POST" AndAlso req.Path = "/me/videos" Then
             ' url is the one the upload host answered, the file's id its last segment.
-            Dim url As String = If(req.Param("url"), "").Replace("\/", "/")
+            Dim url As String = If(req.Param("url"), "")
             Dim upload As Dictionary(Of String, String) = Store.FindRecord("uploads", "id", url.Substring(url.LastIndexOf("/"c) + 1))
-            If upload Is Nothing OrElse upload("site") <> "dailymotion" OrElse upload("user") <> user.User Then
+            If upload Is Nothing OrElse upload("site") <> "dailymotion" OrElse upload("user") <> user.User OrElse Not url.StartsWith("http://" & UploadHost & "/files/") Then
                 Return Response.Json("{""error"":{""code"":400,""message"":""Unknown upload url""}}", 400)
             End If
             Dim videoid As String = "x" & Store.NewId(6)
@@ -44,7 +44,7 @@ Public Class Dailymotion
                          "page", "http://dai.ly/" & videoid, "videoid", videoid, "title", Store.Clean(req.Param("title")),
                          "description", Store.Clean(req.Param("description")), "tags", Store.Clean(req.Param("tags")), "channel", req.Param("channel"),
                          "published", req.Param("published"))
-            Return Response.Json(Response.J("id", videoid))
+            Return Response.Json(Response.J("id", videoid, "title", Store.Clean(req.Param("title"))))
         End If
         Return Response.Json("{""error"":{""code"":404,""message"":""Not found""}}", 404)
     End Function
@@ -60,6 +60,7 @@ Public Class Dailymotion
         Dim file As UploadedFile = req.Files.Find(Function(f) f.FieldName = "file")
         If file Is Nothing Then Return Response.Json(Response.J("error", "no file"), 400)
         Store.SaveUpload("dailymotion", slot, user, file, "")
-        Return Response.Json(Response.J("url", "http://" & UploadHost & "/files/" & slot))
+        ' JSON as the site writes it, with its slashes escaped.
+        Return Response.Json(Response.J("url", "http://" & UploadHost & "/files/" & slot).Replace("/", "\/"))
     End Function
 End Class

@@ -66,7 +66,11 @@ Public Class FormsTests
 
     <Fact>
     Public Sub TrimDialogReturnsTheRangeDraggedOnTheBar()
-        Dim trim As New Preview("/nonexistent/clip.avi", 60, 0, 60)
+        Dim trim As New Preview("/nonexistent/clip.avi", 60, 5, 40)
+        Dim time As Func(Of Integer, String) = Function(s) New General().MiliSecondsToTime(s * 1000)
+        ' Opened with the range saved before.
+        Assert.Equal(time(5), Find(Of Label)(trim, "lblstarttime").Text)
+        Assert.Equal(time(40), Find(Of Label)(trim, "lblendtime").Text)
         Dim bar As RangeBar = Find(Of RangeBar)(trim, "rangeBar1")
         Dim changing As Integer = 0
         AddHandler bar.RangeChanging, Sub() changing += 1
@@ -74,14 +78,15 @@ Public Class FormsTests
             Sub()
                 ' For 0..60 s a mark sits at 4 + s * (Width - 9) / 60.
                 Dim at As Func(Of Integer, Integer) = Function(s) 4 + CInt(s * (bar.Width - 9) / 60)
-                Drag(bar, at(0), at(10))
-                Drag(bar, at(60), at(50))
+                Drag(bar, at(5), at(10))
+                Drag(bar, at(40), at(50))
                 Find(Of Button)(trim, "button1").PerformClick()
             End Sub
 
         Assert.Equal(DialogResult.OK, trim.ShowDialog())
         Assert.Equal(10, trim.start)
         Assert.Equal(50, trim.end)
+        Assert.Equal(time(50), Find(Of Label)(trim, "lblendtime").Text)
         Assert.True(changing >= 2)
     End Sub
 
@@ -116,6 +121,25 @@ Public Class FormsTests
         Assert.Equal(DialogResult.OK, Press(New Login, "btnlogin", "txtusername", "demo@landalia.example", "txtpassword", "demo1234"))
         Assert.Equal(1001, SharedValue.UserID)
         Assert.Equal("Demo User", SharedValue.DisplayName)
+
+        ' With the bridge out of reach, the sign-in saved on this computer is taken.
+        SharedValue.UserID = -1
+        Dim bridge As FieldInfo = GetType(LandaliaFunction).GetField("BridgeSSLURL")
+        Dim address As Object = bridge.GetValue(Nothing)
+        bridge.SetValue(Nothing, "https://bridge.invalid/bridge.aspx")
+        Try
+            Assert.True(LandaliaFunction.LoginAuthorization("demo@landalia.example", "demo1234", False))
+        Finally
+            bridge.SetValue(Nothing, address)
+        End Try
+        Assert.Equal(1001, SharedValue.UserID)
+
+        ' A Facebook account whose token the site no longer takes is a failed sign-in.
+        Dim facebook As New ServerInfo With {.ServerGuid = Guid.NewGuid, .ServerName = "Old Facebook", .ServerType = 1002, .UserName = "Facebook Access code", .Password = "expired"}
+        Call New Settings().SaveServer(facebook)
+        messages.Clear()
+        Assert.Equal(DialogResult.Cancel, Press(New LoginFacebook, "loginwithfacebook"))
+        Assert.Equal({"Login failed"}, messages)
     End Sub
 
     <Fact>
@@ -125,9 +149,9 @@ Public Class FormsTests
         Assert.Equal(-1, SharedValue.UserID)
 
         Dim email As String = "ann." & Guid.NewGuid.ToString("N") & "@example.org"
-        Assert.Equal(DialogResult.OK, Press(New Register, "btnregister", "txtemail", email, "txtfirstname", "Ann", "txtlastname", "Lee", "txtpassword", "secret99"))
+        Assert.Equal(DialogResult.OK, Press(New Register, "btnregister", "txtemail", email, "txtfirstname", "Ann", "txtlastname", "Lee & Co", "txtpassword", "secret 99&#"))
         Assert.NotEqual(-1, SharedValue.UserID)
-        Assert.Equal("Ann Lee", SharedValue.DisplayName)
-        Assert.True(LandaliaFunction.LoginAuthorization(email, "secret99", False))
+        Assert.Equal("Ann Lee & Co", SharedValue.DisplayName)
+        Assert.True(LandaliaFunction.LoginAuthorization(email, "secret 99&#", False))
     End Sub
 End Class

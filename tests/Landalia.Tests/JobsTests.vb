@@ -81,7 +81,7 @@ Public Class JobsTests
         options.EnablePopupNotification = False
         options.EmailNotification = False
         settings.SaveOptions(options)
-        settings.SaveServer(New ServerInfo With {.ServerGuid = Guid.NewGuid, .ServerName = "Test Blip", .ServerType = 1009, .UserName = "blipuser", .Password = "blippass123"})
+        settings.SaveServer(New ServerInfo With {.ServerGuid = Guid.NewGuid, .ServerName = "Test Blip", .ServerType = 1009, .UserName = "blipuser", .Password = "blip&pass#123"})
         Dim clip As String = Path.Combine(folder, "clip.avi")
         Process.Start(New ProcessStartInfo("/usr/bin/ffmpeg", "-v error -y -f lavfi -i testsrc=size=320x240:rate=25:duration=3 -f lavfi -i sine=duration=3 " & clip) With {.UseShellExecute = False}).WaitForExit()
         Dim title As String = "Embed test " & Guid.NewGuid.ToString("N").Substring(0, 8)

@@ -58,14 +58,21 @@ Public Class RecordingTests
     Public Sub WebcamRecordingIsAddedToTheMainWindow()
         Dim recorder As RecordVideo = Nothing
         Dim stillOpen As Boolean
+        Dim answer = Sub(text As String) Steps(1000, Sub() Application.OpenForms.Cast(Of Form)().SelectMany(Function(box) box.Controls.OfType(Of Button)()).First(Function(b) b.Text = text).PerformClick())
         Steps(2000,
               Sub()
                   recorder = Application.OpenForms.OfType(Of RecordVideo)().Single()
                   recorder.ToolStripStartRecordingBtn.PerformClick()
               End Sub,
               Sub()
-                  ' "Do you have finish recording?" is answered Yes, which closes the recorder.
-                  Steps(1000, Sub() Application.OpenForms.Cast(Of Form)().SelectMany(Function(box) box.Controls.OfType(Of Button)()).First(Function(b) b.Text = "Yes").PerformClick())
+                  ' "Do you have finish recording?" is answered No, and a second recording is made.
+                  answer("No")
+                  recorder.ToolStripStopRecordingBtn.PerformClick()
+              End Sub,
+              Sub() recorder.ToolStripStartRecordingBtn.PerformClick(),
+              Sub()
+                  ' Answered Yes, which closes the recorder.
+                  answer("Yes")
                   recorder.ToolStripStopRecordingBtn.PerformClick()
               End Sub,
               Sub()
@@ -78,7 +85,8 @@ Public Class RecordingTests
 
         Assert.False(stillOpen)
         Assert.True(main.Enabled)
-        AssertAdded("WebcamRecording.avi")
+        Assert.True(New FileInfo(Path.Combine(folder, "Recording", "WebcamRecording.avi")).Length > 0)
+        AssertAdded("WebcamRecording (2).avi")
     End Sub
 
     <Fact>

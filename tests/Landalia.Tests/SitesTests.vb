@@ -16,8 +16,6 @@ Public Class SitesTests
         Directory.CreateDirectory(folder)
         SharedValue.UserID = -1
         SharedValue.UserCancel = False
-        ' As the main window leaves it on closing: an earlier partner account test set it to 2000.
-        SharedValue.ServerType = -1
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -64,11 +62,17 @@ Public Class SitesTests
     <Theory>
     <InlineData(1006, "dmuser", "dmpass123")>
     <InlineData(1005, "vduser", "vdpass123")>
-    <InlineData(1009, "blipuser", "blippass123")>
+    <InlineData(1009, "blipuser", "blip&pass#123")>
     <InlineData(1001, "ytuser@landalia.example", "ytpass123")>
     <InlineData(2000, "dnnuser", "dnnpass123")>
     Public Sub AccountTestPassesWithTheSiteAccountOnly(type As Integer, user As String, password As String)
         Assert.True(TestConnection(type, user, password))
+        If type = 1009 Then
+            ' The test video reaches Blip byte for byte.
+            Dim sent As New MemoryStream
+            GetType(AddEditAccounts).Assembly.GetManifestResourceStream("Landalia.landalia.mp4").CopyTo(sent)
+            Assert.Equal(sent.ToArray(), File.ReadAllBytes(Records("uploads").Last(Function(r) r("site") = "blip")("file")))
+        End If
         Assert.False(TestConnection(type, user, password & "x"))
     End Sub
 
@@ -145,6 +149,8 @@ Public Class SitesTests
                     CType(open, Options).Button2.PerformClick()
                 End If
             End Sub
+        ' A partner account was tested earlier in this session.
+        SharedValue.ServerType = 2000
         Global.Landalia.My.MyProject.Forms.Landalia2 = Nothing
         Dim main As Landalia2 = Global.Landalia.My.MyProject.Forms.Landalia2
         Dim listed, disposed As Boolean
@@ -183,10 +189,10 @@ Public Class SitesTests
         Dim accounts As ServerInfo() = {
             New ServerInfo With {.ServerGuid = Guid.NewGuid, .ServerName = "Test Dailymotion", .ServerType = 1006, .UserName = "dmuser", .Password = "dmpass123"},
             New ServerInfo With {.ServerGuid = Guid.NewGuid, .ServerName = "Test Viddler", .ServerType = 1005, .UserName = "vduser", .Password = "vdpass123"},
-            New ServerInfo With {.ServerGuid = Guid.NewGuid, .ServerName = "Test Blip", .ServerType = 1009, .UserName = "blipuser", .Password = "blippass123"}}
+            New ServerInfo With {.ServerGuid = Guid.NewGuid, .ServerName = "Test Blip & Co", .ServerType = 1009, .UserName = "blipuser", .Password = "blip&pass#123"}}
         Dim clip As String = Path.Combine(folder, "clip.avi")
         Process.Start(New ProcessStartInfo("/usr/bin/ffmpeg", "-v error -y -f lavfi -i testsrc=size=320x240:rate=25:duration=3 -f lavfi -i sine=duration=3 " & clip) With {.UseShellExecute = False}).WaitForExit()
-        Dim title As String = "Sites test " & Guid.NewGuid.ToString("N").Substring(0, 8)
+        Dim title As String = "Sites test " & Guid.NewGuid.ToString("N").Substring(0, 8) & " & more"
 
         ' A new main window (its default instance), as at start, which lists the accounts saved here.
         For Each account As ServerInfo In accounts
@@ -214,8 +220,8 @@ Public Class SitesTests
             Dim stored = Records("uploads").LastOrDefault(Function(r) r.ContainsKey("title") AndAlso r("title") = title AndAlso r("site") = site)
             Assert.NotNull(stored)
             Assert.True(New FileInfo(stored("file")).Length > 1000, site)
-            ' The program hands each site's page address on to the bridge.
-            Assert.Contains(Records("videos"), Function(r) r("url") = stored("page") AndAlso r("title") = title)
+            ' The program hands each site's page address on to the bridge, with the account's name.
+            Assert.Contains(Records("videos"), Function(r) r("url") = stored("page") AndAlso r("title") = title AndAlso accounts.Any(Function(a) a.ServerName = r("server")))
         Next
     End Sub
 

@@ -43,7 +43,7 @@ Public Class UploadTests
             New ServerInfo With {.ServerGuid = Guid.NewGuid, .ServerName = "Test Vimeo", .ServerType = 1003, .UserName = "vm8d2f4b6a1c9e3757", .Password = "vmsecret5a1e9c3d7b2f"},
             New ServerInfo With {.ServerGuid = Guid.NewGuid, .ServerName = "Test Partner", .ServerType = 2000, .UserName = "dnnuser", .Password = "dnnpass123", .APPID = New Guid(PartnerAPP)},
             New ServerInfo With {.ServerGuid = Guid.NewGuid, .ServerName = "Test Facebook", .ServerType = 1002, .UserName = "Facebook Access code", .Password = "FBTOKEN-fb-user-7c1e9a"},
-            New ServerInfo With {.ServerGuid = Guid.NewGuid, .ServerName = "Test Blip", .ServerType = 1009, .UserName = "blipuser", .Password = "blippass123", .SelectedTwitterServer = twitter.ServerGuid}}
+            New ServerInfo With {.ServerGuid = Guid.NewGuid, .ServerName = "Test Blip", .ServerType = 1009, .UserName = "blipuser", .Password = "blip&pass#123", .SelectedTwitterServer = twitter.ServerGuid}}
         settings.SaveServer(twitter)
         For Each account As ServerInfo In accounts
             settings.SaveServer(account)

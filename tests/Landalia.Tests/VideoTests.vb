@@ -81,6 +81,10 @@ Public Class VideoTests
         Global.Landalia.My.MyProject.Forms.Landalia2 = Nothing
         Dim main As Landalia2 = Global.Landalia.My.MyProject.Forms.Landalia2
         main.Show()
+        ' Text dragged over the window is not taken for a file.
+        Dim words As New DragEventArgs(New DataObject(DataFormats.Text, "clip"), 0, 0, 0, DragDropEffects.All, DragDropEffects.None)
+        GetType(Control).GetMethod("OnDragEnter", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(main, {words})
+        Assert.Equal(DragDropEffects.None, words.Effect)
         Dim drop As New DragEventArgs(New DataObject(DataFormats.FileDrop, New String() {probe}), 0, 0, 0, DragDropEffects.Move, DragDropEffects.Move)
         GetType(Control).GetMethod("OnDragDrop", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(main, {drop})
         Pump(2500)

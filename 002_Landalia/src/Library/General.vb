@@ -194,8 +194,8 @@ Public Class General
     End Sub
 
     ''' <summary>
-    ''' GetString reverses this only when it uses the same algorithm and passphrase. On failure the
-    ''' exception text is returned instead of ciphertext.
+    ''' GetString reverses this only when it uses the same algorithm and passphrase. On failure an
+    ''' empty string is returned.
     ''' </summary>
     Public Function SaveString(ByVal text As String) As String
         Try
@@ -205,7 +205,7 @@ Public Class General
             crypt.SetSecretKeyViaPassPhrase(UnlockCode.GetSUnclockCode)
             Return crypt.EncodeBase64(crypt.EncryptStr(text))
         Catch ex As Exception
-            Return ex.ToString
+            Return ""
         End Try
     End Function
     ''' <summary>
@@ -250,10 +250,10 @@ Public Class General
             crypt.UnlockComponent(UnlockCode.GetCUnclockCode)
             crypt.SetAlgorithmRijndael()
             crypt.SetSecretKeyViaPassPhrase(UnlockCode.GetSUnclockCode)
-            ' On failure the exception text is returned as if it were the decrypted string.
+            ' Text that is corrupt or was made with another key reads as an empty string.
             Return crypt.DecryptStr(crypt.DecodeBase64(text))
         Catch ex As Exception
-            Return ex.ToString
+            Return ""
         End Try
     End Function
     Public Shared Sub SelectCountry(ByVal country As String, ByVal txtcountry As ComboBox)

@@ -168,11 +168,11 @@ Public Class LandaliaFunction
             loginfo.VideoTitle = myHttp.UrlEncode(loginfo.VideoTitle)
             loginfo.VideoKeywords = myHttp.UrlEncode(loginfo.VideoKeywords)
             Dim html As String = LandaliaFunction.BridgeSSLURL & "?userid=" & loginfo.UserID & "&method=addvideo" & _
-            "&VTIID=" & loginfo.VideoGuidID & "&ServerName=" & loginfo.ServerName & "&apikey=" & _
+            "&VTIID=" & loginfo.VideoGuidID & "&ServerName=" & myHttp.UrlEncode(loginfo.ServerName) & "&apikey=" & _
             LandaliaFunction.APIKEYBridge & "&ServerGuid=" & loginfo.ServerGuid & _
             "&VideoDescription=" & loginfo.VideoDescription & "&VideoKeywords=" & loginfo.VideoKeywords & _
-            "&VideoTitle=" & loginfo.VideoTitle & "&DateSent=" & loginfo.DateSent & "&VideoURL=" & loginfo.VideoURL & "&type=" & loginfo.Type & _
-            "&status=" & loginfo.Status & "&message=" & loginfo.Message
+            "&VideoTitle=" & loginfo.VideoTitle & "&DateSent=" & loginfo.DateSent & "&VideoURL=" & myHttp.UrlEncode(loginfo.VideoURL) & "&type=" & loginfo.Type & _
+            "&status=" & loginfo.Status & "&message=" & myHttp.UrlEncode(loginfo.Message)
             Dim strxml As String = myHttp.QuickGetStr(html)
             Dim result As InfoList.ResultInfo = ReadResutl(strxml)
             If result.Result Then
@@ -316,7 +316,7 @@ Public Class LandaliaFunction
     Public Shared Function LoginAuthorization(ByVal username As String, ByVal password As String, ByVal facebook As Boolean) As Boolean
         Dim valid As Boolean = False
         Try
-            Dim url As String = BridgeSSLURL & String.Format("?username={0}&passwd={1}&apikey={2}&method={3}", username, password, APIKEYBridge, "login")
+            Dim url As String = BridgeSSLURL & String.Format("?username={0}&passwd={1}&apikey={2}&method={3}", System.Web.HttpUtility.UrlEncode(username), System.Web.HttpUtility.UrlEncode(password), APIKEYBridge, "login")
             Dim myHttp As New Http
             myHttp.UnlockComponent(UnlockCode.GetHTTPUnlockCode())
 
@@ -339,7 +339,7 @@ Public Class LandaliaFunction
             ' Check if saved login information
             Dim settings As New Software.Settings()
             Dim user As InfoList.UserInfo = settings.GetUser()
-            If user.UserName = username And user.Password = password Then
+            If user.LandaliaUserName = username And user.Password = password Then
                 SharedValue.UserID = user.UserID
                 SharedValue.Password = password
                 SharedValue.LandaliaUserName = username
@@ -449,9 +449,9 @@ Public Class LandaliaFunction
     Public Shared Function ChangePassword(ByVal password As String, ByVal newpassword As String) As Boolean
         Dim changed As Boolean = False
         Try
-            Dim url As String = BridgeSSLURL & "?username=" & SharedValue.LandaliaUserName & "&method=changepassword" & _
-            "&passwd=" & password & "&apikey=" & APIKEYBridge & "&userid=" & SharedValue.UserID & _
-            "&newpasswd=" & newpassword
+            Dim url As String = BridgeSSLURL & "?username=" & System.Web.HttpUtility.UrlEncode(SharedValue.LandaliaUserName) & "&method=changepassword" & _
+            "&passwd=" & System.Web.HttpUtility.UrlEncode(password) & "&apikey=" & APIKEYBridge & "&userid=" & SharedValue.UserID & _
+            "&newpasswd=" & System.Web.HttpUtility.UrlEncode(newpassword)
 
             Dim myHttp As New Http
             myHttp.UnlockComponent(UnlockCode.GetHTTPUnlockCode())
@@ -477,8 +477,8 @@ Public Class LandaliaFunction
         Dim newuser As Boolean = False
         Try
             'Create new User
-            Dim url As String = BridgeSSLURL & "?username=" & username & "&method=registernewuser" & _
-            "&password=" & password & "&apikey=" & APIKEYBridge & "&ft=" & firstname & "&ln=" & lastname & "&facebook=" & facebook
+            Dim url As String = BridgeSSLURL & "?username=" & System.Web.HttpUtility.UrlEncode(username) & "&method=registernewuser" & _
+            "&password=" & System.Web.HttpUtility.UrlEncode(password) & "&apikey=" & APIKEYBridge & "&ft=" & System.Web.HttpUtility.UrlEncode(firstname) & "&ln=" & System.Web.HttpUtility.UrlEncode(lastname) & "&facebook=" & facebook
 
             Dim myHttp As New Http
             myHttp.UnlockComponent(UnlockCode.GetHTTPUnlockCode())

@@ -245,7 +245,7 @@ Public Class List
         info.Add(New InfoList.CountryInfo("Uganda", "UG"))
         info.Add(New InfoList.CountryInfo("Ukraine", "UA"))
         info.Add(New InfoList.CountryInfo("United Arab Emirates", "AE"))
-        info.Add(New InfoList.CountryInfo("United Kingdom", "UK"))
+        info.Add(New InfoList.CountryInfo("United Kingdom", "GB"))
         info.Add(New InfoList.CountryInfo("United States", "US"))
         info.Add(New InfoList.CountryInfo("Uruguay", "UY"))
         info.Add(New InfoList.CountryInfo("US Minor Outlying Islands", "UM"))
@@ -302,7 +302,7 @@ Public Class List
         info.Add(New InfoList.RegionInfo("Newfoundland and Labrador", "NL"))
         info.Add(New InfoList.RegionInfo("Northwest Territories", "NT"))
         info.Add(New InfoList.RegionInfo("Nova Scotia", "NS"))
-        info.Add(New InfoList.RegionInfo("Nunavut", "NV"))
+        info.Add(New InfoList.RegionInfo("Nunavut", "NU"))
         info.Add(New InfoList.RegionInfo("Ontario", "ON"))
         info.Add(New InfoList.RegionInfo("Prince Edward Island", "PE"))
         ' This display name contains a non-ASCII character. The source file, and anything that

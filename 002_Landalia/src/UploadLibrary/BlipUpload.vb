@@ -20,9 +20,9 @@ Public Class BlipUpload
                 Dim http As New Chilkat.Http()
                 http.UnlockComponent(Landalia.Library.UnlockCode.GetHTTPUnlockCode)
 
-                videoinfo.VideoTitle = http.UrlEncode(videoinfo.VideoTitle)
-                videoinfo.VideoKeywords = http.UrlEncode(videoinfo.VideoKeywords)
-                videoinfo.VideoDescription = http.UrlEncode(videoinfo.VideoDescription)
+                videoinfo.VideoTitle = http.UrlDecode(videoinfo.VideoTitle)
+                videoinfo.VideoKeywords = http.UrlDecode(videoinfo.VideoKeywords)
+                videoinfo.VideoDescription = http.UrlDecode(videoinfo.VideoDescription)
 
                 Dim uploadObj As New Chilkat.Upload()
 
@@ -34,7 +34,7 @@ Public Class BlipUpload
                 Dim poweredbystr As String = ""
                 If Library.SharedValue.ProVersion = False Then poweredbystr = Library.SharedValue.PoweredBy
 
-                uploadObj.Path = String.Format("?skin=api&section=file&cmd=post&post=1&userlogin={0}&password={1}&title={2}&nsfw=0&description={3}&topics={4}&license=2&categories_id=9", serverinfo.UserName, serverinfo.Password, videoinfo.VideoTitle, videoinfo.VideoDescription & poweredbystr, videoinfo.VideoKeywords)
+                uploadObj.Path = String.Format("?skin=api&section=file&cmd=post&post=1&userlogin={0}&password={1}&title={2}&nsfw=0&description={3}&topics={4}&license=2&categories_id=9", http.UrlEncode(serverinfo.UserName), http.UrlEncode(serverinfo.Password), http.UrlEncode(videoinfo.VideoTitle), http.UrlEncode(videoinfo.VideoDescription & poweredbystr), http.UrlEncode(videoinfo.VideoKeywords))
 
                 uploadObj.AddFileReference("file", videoinfo.OutputVideoPath & videoinfo.OutputVideoName)
 
@@ -43,6 +43,7 @@ Public Class BlipUpload
                     If Library.SharedValue.UserCancel Then
                         videoinfo.UploadSuccess = False
                         uploadObj.AbortUpload()
+                        Landalia.Library.SharedValue.VideoStatus = 1
                         Exit Function
                     End If
                     progressbar.Value = CInt(uploadObj.PercentUploaded)
@@ -79,6 +80,7 @@ Public Class BlipUpload
             Dim success As Boolean = False
 
             Dim upload As New Chilkat.Upload()
+            Dim http As New Chilkat.Http()
 
             upload.IdleTimeoutMs = 6000000
 
@@ -86,7 +88,7 @@ Public Class BlipUpload
             upload.Port = 443
             upload.Hostname = "uploads.blip.tv"
 
-            upload.Path = String.Format("?skin=api&section=file&cmd=post&post=1&userlogin={0}&password={1}&title={2}&nsfw=0&description={3}&topics={4}&license=2&categories_id=9", username, password, "Landalia.com", "Landalia test connection", "Landalia")
+            upload.Path = String.Format("?skin=api&section=file&cmd=post&post=1&userlogin={0}&password={1}&title={2}&nsfw=0&description={3}&topics={4}&license=2&categories_id=9", http.UrlEncode(username), http.UrlEncode(password), "Landalia.com", http.UrlEncode("Landalia test connection"), "Landalia")
 
             upload.AddFileReference("file", filepath)
 

@@ -92,7 +92,7 @@ Public Class DailyMotion
             Try
 
                 Dim poweredbystr As String = ""
-                If Library.SharedValue.ProVersion = False Then poweredbystr = Library.SharedValue.PoweredBy
+                If Library.SharedValue.ProVersion = False And Retry = 1 Then poweredbystr = Library.SharedValue.PoweredBy
 
                 Dim http As New Chilkat.Http
                 http.UnlockComponent(Landalia.Library.UnlockCode.GetHTTPUnlockCode)
@@ -103,10 +103,11 @@ Public Class DailyMotion
 
                 Dim upload As New Chilkat.Upload
                 upload.IdleTimeoutMs = 3600000
-                upload.Ssl = False
+                upload.Ssl = UploadURL.StartsWith("https://")
+                If upload.Ssl Then upload.Port = 443
 
                 upload.Hostname = UploadURL.Replace("http://", "").Replace("https://", "").Split("/"c)(0)
-                upload.Path = "/" & UploadURL.Replace("http://", "").Replace("https://", "").Split("/"c)(1) & "&access_token" & AccessToken
+                upload.Path = "/" & UploadURL.Replace("http://", "").Replace("https://", "").Split("/"c)(1) & "&access_token=" & AccessToken
 
                 upload.AddFileReference("file", videoinfo.OutputVideoPath & videoinfo.OutputVideoName)
                 Dim success As Boolean = upload.BeginUpload()
@@ -147,7 +148,7 @@ Public Class DailyMotion
         For Each item As String In response.Split(""""c)
             If Not item = ":" Then
                 If FoundURLFlag Then
-                    ValidationURL = item
+                    ValidationURL = item.Replace("\", "")
                     Exit For
                 End If
                 If item.Contains("url") Then FoundURLFlag = True
@@ -187,7 +188,7 @@ Public Class DailyMotion
 
         If resp Is Nothing Then Exit Sub
 
-        SaveURL(resp.BodyStr.Split(":"c)(1).Replace("""", "").Replace("}", ""), videoinfo, serverinfo)
+        SaveURL(resp.BodyStr.Split(":"c)(1).Split(","c)(0).Replace("""", "").Replace("}", ""), videoinfo, serverinfo)
     End Sub
 
     Private Sub SaveURL(ByVal vidid As String, ByVal VideoInfo As Library.InfoList.VideoInfo, ByVal serverinfo As Library.InfoList.ServerInfo)

@@ -51,7 +51,7 @@ Public Class LandaliaServerUpload
             Dim myWebRequest As WebRequest
             Dim myWebResponse As HttpWebResponse
             If username.Length < 1 OrElse password.Length < 1 Then Return _result
-            str = "https://landalia.example/DesktopModules/myvarchive/Authentication.aspx?username=" + username + "&passwd=" + password + "&apikey=" + APIKey + "&facebook=" + CStr(facebook)
+            str = "https://landalia.example/DesktopModules/myvarchive/Authentication.aspx?username=" + HttpUtility.UrlEncode(username) + "&passwd=" + HttpUtility.UrlEncode(password) + "&apikey=" + APIKey + "&facebook=" + CStr(facebook)
             myWebRequest = WebRequest.Create(str)
             myWebResponse = myWebRequest.GetResponse()
             Dim objEncoding As Encoding

@@ -85,7 +85,7 @@ Public Class ViddlerUpload
 
     Public Function Upload(ByVal videoinfo As Library.InfoList.VideoInfo, ByVal serverinfo As Library.InfoList.ServerInfo, ByVal progress As ProgressBar) As Boolean
         If Library.SharedValue.UserCancel = True Then Exit Function
-        GetUploadEndpoint()
+        If GetUploadEndpoint() = False Then Return False
         Dim UploadSuccess As Boolean = False
         Dim cont As Integer = 0
         While UploadSuccess = False
@@ -100,7 +100,7 @@ Public Class ViddlerUpload
 
             Try
                 Dim WaterMark As String = ""
-                If Library.SharedValue.ProVersion = False Then
+                If Library.SharedValue.ProVersion = False And cont = 1 Then
                     WaterMark = Library.SharedValue.PoweredBy
                 End If
 
@@ -112,7 +112,7 @@ Public Class ViddlerUpload
                 Dim UploadChilkat As New Chilkat.Upload
                 UploadChilkat.IdleTimeoutMs = 3600000
                 UploadChilkat.Hostname = Me.uploadurl
-                UploadChilkat.Path = String.Format(Me.path + "?key={0}&sessionid={1}&title={2}&tags={3}&description={4}&make_public=0&uploadtoken={5}", APIkey, authCode, videoinfo.VideoTitle, videoinfo.VideoKeywords, videoinfo.VideoDescription, token)
+                UploadChilkat.Path = String.Format(Me.path + "?key={0}&sessionid={1}&title={2}&tags={3}&description={4}&make_public=0&uploadtoken={5}", APIkey, authCode, http.UrlEncode(videoinfo.VideoTitle), http.UrlEncode(videoinfo.VideoKeywords), http.UrlEncode(videoinfo.VideoDescription), token)
                 UploadChilkat.AddFileReference("file", videoinfo.OutputVideoPath + videoinfo.OutputVideoName)
 
                 Dim success As Boolean = UploadChilkat.BeginUpload

@@ -1090,6 +1090,7 @@ Namespace Library.Software
                         MyXml2 = MyXml2.GetChildWithTag("Server")
                         While Not MyXml2 Is Nothing
                             Dim Result As Chilkat.Xml = MyXml2.FindNextRecord("ServerGuid", ServerGuid)
+                            If Result Is Nothing Then Exit While
                             MyXml.GetRoot2()
                             Result.RemoveFromTree()
                             MyXml.SaveXml(ConfigFile)
