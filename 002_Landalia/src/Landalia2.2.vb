@@ -522,7 +522,8 @@ Partial Public Class Landalia2
         Dim finish As Integer = 0
         duration = 0
         finish = 0
-        duration = VideoInfo.Duration
+        ' Duration holds the trimmed length once the clip is cut, so the bar's total is read from the file.
+        duration = GetDuration(New AddVideo(VideoInfo.InputVideoPath & VideoInfo.InputVideoName).duration)
         start = VideoInfo.VideoStart
         finish = VideoInfo.VideoEnd
 

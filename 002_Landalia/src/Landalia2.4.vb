@@ -111,6 +111,11 @@ Partial Public Class Landalia2
                                 errosr.lblerror.Text = "Error Sending video to " & ServerInfo.ServerName & " Code (1000)"
                                 errosr.Show()
                             End If
+                        Else
+                            Dim errosr As New ErrorMessage
+                            errosr.strerror = "Error Sending video to " & ServerInfo.ServerName & " Code (1000)"
+                            errosr.lblerror.Text = "Error Sending video to " & ServerInfo.ServerName & " Code (1000)"
+                            errosr.Show()
                         End If
                     Else
                         Dim errosr As New ErrorMessage

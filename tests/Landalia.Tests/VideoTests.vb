@@ -92,9 +92,27 @@ Public Class VideoTests
         File.Delete(preview)
         Pump(4500)
         Dim shown As Drawing.Image = main.PreviewPicture.Image
+        ' Cut to 1-3 s in the crop dialog and opened again, its bar still spans the whole clip.
+        Dim crops As New List(Of Preview)
+        Dim bars As New List(Of RangeBar)
+        Dim save As New Timer With {.Interval = 300}
+        AddHandler save.Tick, Sub()
+                                  For Each crop As Preview In Application.OpenForms.OfType(Of Preview)().Where(Function(p) Not crops.Contains(p)).ToList()
+                                      crops.Add(crop)
+                                      bars.Add(Find(Of RangeBar)(crop, "rangeBar1"))
+                                      bars.Last().RangeMinimum = 1
+                                      Find(Of Button)(crop, "button1").PerformClick()
+                                  Next
+                              End Sub
+        save.Start()
+        Find(Of Button)(main, "btncrop").PerformClick()
+        Find(Of Button)(main, "btncrop").PerformClick()
+        save.Stop()
         main.Close()
         Assert.Equal(New Drawing.Size(320, 240), shown.Size)
         Assert.False(File.Exists(preview))
+        Assert.Equal(3, bars(1).TotalMaximum)
+        Assert.Equal(3, bars(1).RangeMaximum)
     End Sub
 
     <Fact>

@@ -32,7 +32,7 @@ Public Class BlipUpload
                 uploadObj.Port = 443
                 uploadObj.Hostname = "uploads.blip.tv"
                 Dim poweredbystr As String = ""
-                If Library.SharedValue.ProVersion = False Then poweredbystr = Library.SharedValue.PoweredBy
+                If Library.SharedValue.ProVersion = False And Not videoinfo.VideoDescription.EndsWith(Library.SharedValue.PoweredBy) Then poweredbystr = Library.SharedValue.PoweredBy
 
                 uploadObj.Path = String.Format("?skin=api&section=file&cmd=post&post=1&userlogin={0}&password={1}&title={2}&nsfw=0&description={3}&topics={4}&license=2&categories_id=9", http.UrlEncode(serverinfo.UserName), http.UrlEncode(serverinfo.Password), http.UrlEncode(videoinfo.VideoTitle), http.UrlEncode(videoinfo.VideoDescription & poweredbystr), http.UrlEncode(videoinfo.VideoKeywords))
 

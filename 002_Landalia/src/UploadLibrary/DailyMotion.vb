@@ -92,7 +92,7 @@ Public Class DailyMotion
             Try
 
                 Dim poweredbystr As String = ""
-                If Library.SharedValue.ProVersion = False And Retry = 1 Then poweredbystr = Library.SharedValue.PoweredBy
+                If Library.SharedValue.ProVersion = False And Not videoinfo.VideoDescription.EndsWith(Library.SharedValue.PoweredBy) Then poweredbystr = Library.SharedValue.PoweredBy
 
                 Dim http As New Chilkat.Http
                 http.UnlockComponent(Landalia.Library.UnlockCode.GetHTTPUnlockCode)

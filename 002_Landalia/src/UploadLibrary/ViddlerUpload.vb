@@ -100,7 +100,7 @@ Public Class ViddlerUpload
 
             Try
                 Dim WaterMark As String = ""
-                If Library.SharedValue.ProVersion = False And cont = 1 Then
+                If Library.SharedValue.ProVersion = False And Not videoinfo.VideoDescription.EndsWith(Library.SharedValue.PoweredBy) Then
                     WaterMark = Library.SharedValue.PoweredBy
                 End If
 
