@@ -7,7 +7,7 @@ namespace SCREEN2VIDEOLib {
     ///WARNING: Do not modify the contents of this file. If you do your changes 
     ///will be lost when the file is regenerated.
     ///</summary>
-    [System.Runtime.InteropServices.ClassInterfaceAttribute(ClassInterfaceType.None), System.Runtime.InteropServices.TypeLibTypeAttribute(((System.Int16)(16)))]
+    [System.Runtime.InteropServices.ClassInterfaceAttribute(ClassInterfaceType.None), System.Runtime.InteropServices.TypeLibTypeAttribute(16)]
     public sealed class _DScreen2VideoEvents_SinkHelper : _DScreen2VideoEvents {
         
         #region DEvents_Support
@@ -58,15 +58,13 @@ namespace SCREEN2VIDEOLib {
             // Looks up the connection point for the event interface and creates the sink list. The
             // constructor must already have set the container, or this call fails on a null
             // reference.
-            System.Runtime.InteropServices.ComTypes.IConnectionPoint tmpConnectionPoint = null;
             // IID of the event source interface. The byte-array Guid constructor reads the first
             // three fields little-endian, so these bytes are not in the order of the hyphenated
             // text form.
             Guid tmpIID = new Guid(new byte[] { 98, 122, 136, 232, 194, 226, 183, 76, 170, 130, 89, 133, 167, 234, 91, 17 });
             // The ComTypes signature turns a failing HRESULT into an exception. A container that
             // has no connection point for this IID throws here instead of returning null.
-            m_ConnectionPointContainer.FindConnectionPoint(ref tmpIID, out tmpConnectionPoint);
-            m_ConnectionPoint = ((System.Runtime.InteropServices.ComTypes.IConnectionPoint)(tmpConnectionPoint));
+            m_ConnectionPointContainer.FindConnectionPoint(ref tmpIID, out m_ConnectionPoint);
             // A new, empty list is made each time Init runs, and it replaces any earlier list.
             m_aEventSinkHelpers =  new System.Collections.ArrayList();
         }
@@ -94,7 +92,7 @@ namespace SCREEN2VIDEOLib {
     /// TypeLibType 2 is FCanCreate. ClassInterfaceType.None means no class interface is generated,
     /// so members are reached only through the interfaces listed.
     /// </summary>
-    [ComImport, System.Runtime.InteropServices.TypeLibTypeAttribute(((System.Int16)(2))), System.Runtime.InteropServices.ClassInterfaceAttribute(ClassInterfaceType.None), System.Runtime.InteropServices.GuidAttribute("5C95974D-387C-4953-A74D-AC433BE80669")]
+    [ComImport, System.Runtime.InteropServices.TypeLibTypeAttribute(2), System.Runtime.InteropServices.ClassInterfaceAttribute(ClassInterfaceType.None), System.Runtime.InteropServices.GuidAttribute("5C95974D-387C-4953-A74D-AC433BE80669")]
     public partial class AudioCompressorsClass : IAudioCompressors, AudioCompressors {
 
         /// <summary>
@@ -116,13 +114,13 @@ namespace SCREEN2VIDEOLib {
     /// GetEnumerator carries DISPID_NEWENUM (-4) and is flagged FRestricted. The custom marshaler
     /// wraps the control's IEnumVARIANT as an IEnumerator, which lets foreach walk the collection.
     /// </summary>
-    [ComImport, System.Runtime.InteropServices.TypeLibTypeAttribute(((System.Int16)(2))), System.Runtime.InteropServices.ClassInterfaceAttribute(ClassInterfaceType.None), System.Runtime.InteropServices.GuidAttribute("849C9515-DA9D-45F4-BEFA-8637DDE0FA83")]
+    [ComImport, System.Runtime.InteropServices.TypeLibTypeAttribute(2), System.Runtime.InteropServices.ClassInterfaceAttribute(ClassInterfaceType.None), System.Runtime.InteropServices.GuidAttribute("849C9515-DA9D-45F4-BEFA-8637DDE0FA83")]
     public class AudioDevicesClass : IAudioDevices, AudioDevices, System.Collections.IEnumerable {
         
         /// <summary>
         ///Supports the iteration through the collection.
         ///</summary>
-        [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.InternalCall | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig), System.Runtime.InteropServices.DispIdAttribute(-4), System.Runtime.InteropServices.TypeLibFuncAttribute(((System.Int16)(1)))]
+        [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.InternalCall | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig), System.Runtime.InteropServices.DispIdAttribute(-4), System.Runtime.InteropServices.TypeLibFuncAttribute(1)]
         [return: System.Runtime.InteropServices.MarshalAsAttribute(System.Runtime.InteropServices.UnmanagedType.CustomMarshaler, MarshalType="System.Runtime.InteropServices.CustomMarshalers.EnumeratorToEnumVariantMarshaler" +
             ", CustomMarshalers, Version=2.0.0.0, Culture=neutral, PublicKeyToken=b03f5f7f11" +
             "d50a3a")]
@@ -143,7 +141,7 @@ namespace SCREEN2VIDEOLib {
     /// Enumeration works as in AudioDevicesClass: DispId -4, with the enumerator marshaled from
     /// IEnumVARIANT.
     /// </summary>
-    [ComImport, System.Runtime.InteropServices.TypeLibTypeAttribute(((System.Int16)(2))), System.Runtime.InteropServices.ClassInterfaceAttribute(ClassInterfaceType.None), System.Runtime.InteropServices.GuidAttribute("BEDF46E9-9669-4375-AC89-E57B86660E5F")]
+    [ComImport, System.Runtime.InteropServices.TypeLibTypeAttribute(2), System.Runtime.InteropServices.ClassInterfaceAttribute(ClassInterfaceType.None), System.Runtime.InteropServices.GuidAttribute("BEDF46E9-9669-4375-AC89-E57B86660E5F")]
     public class AudioInputPinsClass : IAudioInputPins, AudioInputPins, System.Collections.IEnumerable {
         
         /// <summary>
@@ -159,7 +157,7 @@ namespace SCREEN2VIDEOLib {
         /// <summary>
         ///Supports the iteration through the collection.
         ///</summary>
-        [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.InternalCall | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig), System.Runtime.InteropServices.DispIdAttribute(-4), System.Runtime.InteropServices.TypeLibFuncAttribute(((System.Int16)(1)))]
+        [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.InternalCall | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig), System.Runtime.InteropServices.DispIdAttribute(-4), System.Runtime.InteropServices.TypeLibFuncAttribute(1)]
         [return: System.Runtime.InteropServices.MarshalAsAttribute(System.Runtime.InteropServices.UnmanagedType.CustomMarshaler, MarshalType="System.Runtime.InteropServices.CustomMarshalers.EnumeratorToEnumVariantMarshaler" +
             ", CustomMarshalers, Version=2.0.0.0, Culture=neutral, PublicKeyToken=b03f5f7f11" +
             "d50a3a")]
@@ -170,7 +168,7 @@ namespace SCREEN2VIDEOLib {
     /// TypeLibType 4096 is FDispatchable. Every call goes through IDispatch.Invoke, so the DispIds
     /// bind these methods, not their order in the declaration.
     /// </summary>
-    [ComImport, System.Runtime.InteropServices.TypeLibTypeAttribute(((System.Int16)(4096))), System.Runtime.InteropServices.InterfaceTypeAttribute(ComInterfaceType.InterfaceIsIDispatch), System.Runtime.InteropServices.GuidAttribute("E731F993-3E5D-4667-8D77-0B0FA05A2ED7")]
+    [ComImport, System.Runtime.InteropServices.TypeLibTypeAttribute(4096), System.Runtime.InteropServices.InterfaceTypeAttribute(ComInterfaceType.InterfaceIsIDispatch), System.Runtime.InteropServices.GuidAttribute("E731F993-3E5D-4667-8D77-0B0FA05A2ED7")]
     public interface IAudioCompressors {
 
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.InternalCall | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig), System.Runtime.InteropServices.DispIdAttribute(2)]
@@ -185,7 +183,7 @@ namespace SCREEN2VIDEOLib {
     /// GetEnumerator is redeclared with new so that DispId -4 applies to it rather than to the
     /// inherited IEnumerable member.
     /// </summary>
-    [ComImport, System.Runtime.InteropServices.TypeLibTypeAttribute(((System.Int16)(4096))), System.Runtime.InteropServices.InterfaceTypeAttribute(ComInterfaceType.InterfaceIsIDispatch), System.Runtime.InteropServices.GuidAttribute("5288FC41-5762-443F-8FC9-9E3FB38E3C46")]
+    [ComImport, System.Runtime.InteropServices.TypeLibTypeAttribute(4096), System.Runtime.InteropServices.InterfaceTypeAttribute(ComInterfaceType.InterfaceIsIDispatch), System.Runtime.InteropServices.GuidAttribute("5288FC41-5762-443F-8FC9-9E3FB38E3C46")]
     public interface IAudioDevices : System.Collections.IEnumerable {
 
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.InternalCall | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig), System.Runtime.InteropServices.DispIdAttribute(2)]
@@ -198,7 +196,7 @@ namespace SCREEN2VIDEOLib {
         /// <summary>
         ///Supports the iteration through the collection.
         ///</summary>
-        [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.InternalCall | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig), System.Runtime.InteropServices.DispIdAttribute(-4), System.Runtime.InteropServices.TypeLibFuncAttribute(((System.Int16)(1)))]
+        [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.InternalCall | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig), System.Runtime.InteropServices.DispIdAttribute(-4), System.Runtime.InteropServices.TypeLibFuncAttribute(1)]
         [return: System.Runtime.InteropServices.MarshalAsAttribute(System.Runtime.InteropServices.UnmanagedType.CustomMarshaler, MarshalType="System.Runtime.InteropServices.CustomMarshalers.EnumeratorToEnumVariantMarshaler" +
             ", CustomMarshalers, Version=2.0.0.0, Culture=neutral, PublicKeyToken=b03f5f7f11" +
             "d50a3a")]
@@ -208,7 +206,7 @@ namespace SCREEN2VIDEOLib {
     /// <summary>
     /// GetEnumerator is redeclared with new for the same reason as in IAudioDevices.
     /// </summary>
-    [ComImport, System.Runtime.InteropServices.TypeLibTypeAttribute(((System.Int16)(4096))), System.Runtime.InteropServices.InterfaceTypeAttribute(ComInterfaceType.InterfaceIsIDispatch), System.Runtime.InteropServices.GuidAttribute("3F32BC4C-D728-4F25-9678-35A0E74FA96C")]
+    [ComImport, System.Runtime.InteropServices.TypeLibTypeAttribute(4096), System.Runtime.InteropServices.InterfaceTypeAttribute(ComInterfaceType.InterfaceIsIDispatch), System.Runtime.InteropServices.GuidAttribute("3F32BC4C-D728-4F25-9678-35A0E74FA96C")]
     public interface IAudioInputPins : System.Collections.IEnumerable {
 
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.InternalCall | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig), System.Runtime.InteropServices.DispIdAttribute(2)]
@@ -221,7 +219,7 @@ namespace SCREEN2VIDEOLib {
         /// <summary>
         ///Supports the iteration through the collection.
         ///</summary>
-        [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.InternalCall | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig), System.Runtime.InteropServices.DispIdAttribute(-4), System.Runtime.InteropServices.TypeLibFuncAttribute(((System.Int16)(1)))]
+        [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.InternalCall | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig), System.Runtime.InteropServices.DispIdAttribute(-4), System.Runtime.InteropServices.TypeLibFuncAttribute(1)]
         [return: System.Runtime.InteropServices.MarshalAsAttribute(System.Runtime.InteropServices.UnmanagedType.CustomMarshaler, MarshalType="System.Runtime.InteropServices.CustomMarshalers.EnumeratorToEnumVariantMarshaler" +
             ", CustomMarshalers, Version=2.0.0.0, Culture=neutral, PublicKeyToken=b03f5f7f11" +
             "d50a3a")]
@@ -232,7 +230,7 @@ namespace SCREEN2VIDEOLib {
     /// All three members take or return 16-bit shorts for positions, so no position above 32767 can
     /// be expressed.
     /// </summary>
-    [ComImport, System.Runtime.InteropServices.TypeLibTypeAttribute(((System.Int16)(4096))), System.Runtime.InteropServices.InterfaceTypeAttribute(ComInterfaceType.InterfaceIsIDispatch), System.Runtime.InteropServices.GuidAttribute("D183F4A3-D072-4E3E-A100-003136D6840F")]
+    [ComImport, System.Runtime.InteropServices.TypeLibTypeAttribute(4096), System.Runtime.InteropServices.InterfaceTypeAttribute(ComInterfaceType.InterfaceIsIDispatch), System.Runtime.InteropServices.GuidAttribute("D183F4A3-D072-4E3E-A100-003136D6840F")]
     public interface IVideoCompressors {
 
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.InternalCall | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig), System.Runtime.InteropServices.DispIdAttribute(2)]
@@ -250,7 +248,7 @@ namespace SCREEN2VIDEOLib {
     /// Each profile is read back by position as a description (DispId 3) or as a name (DispId 4).
     /// Swapping the DispIds would swap what the two calls return.
     /// </summary>
-    [ComImport, System.Runtime.InteropServices.TypeLibTypeAttribute(((System.Int16)(4096))), System.Runtime.InteropServices.InterfaceTypeAttribute(ComInterfaceType.InterfaceIsIDispatch), System.Runtime.InteropServices.GuidAttribute("5960AD91-6764-4C7E-9E56-C867434D44A3")]
+    [ComImport, System.Runtime.InteropServices.TypeLibTypeAttribute(4096), System.Runtime.InteropServices.InterfaceTypeAttribute(ComInterfaceType.InterfaceIsIDispatch), System.Runtime.InteropServices.GuidAttribute("5960AD91-6764-4C7E-9E56-C867434D44A3")]
     public interface IWMVProfiles {
 
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.InternalCall | System.Runtime.CompilerServices.MethodImplOptions.PreserveSig), System.Runtime.InteropServices.DispIdAttribute(2)]
@@ -268,7 +266,7 @@ namespace SCREEN2VIDEOLib {
     /// <summary>
     /// Same flags as the other creatable classes: FCanCreate, and no generated class interface.
     /// </summary>
-    [ComImport, System.Runtime.InteropServices.TypeLibTypeAttribute(((System.Int16)(2))), System.Runtime.InteropServices.ClassInterfaceAttribute(ClassInterfaceType.None), System.Runtime.InteropServices.GuidAttribute("5A91308C-0AD5-48B2-8B8E-8E37911E0EA7")]
+    [ComImport, System.Runtime.InteropServices.TypeLibTypeAttribute(2), System.Runtime.InteropServices.ClassInterfaceAttribute(ClassInterfaceType.None), System.Runtime.InteropServices.GuidAttribute("5A91308C-0AD5-48B2-8B8E-8E37911E0EA7")]
     public partial class VideoCompressorsClass : IVideoCompressors, VideoCompressors {
 
         /// <summary>
@@ -288,7 +286,7 @@ namespace SCREEN2VIDEOLib {
     /// <summary>
     /// Same flags as the other creatable classes: FCanCreate, and no generated class interface.
     /// </summary>
-    [ComImport, System.Runtime.InteropServices.TypeLibTypeAttribute(((System.Int16)(2))), System.Runtime.InteropServices.ClassInterfaceAttribute(ClassInterfaceType.None), System.Runtime.InteropServices.GuidAttribute("B1AD1EA4-EC1B-4936-8E13-4C6DE4EB5482")]
+    [ComImport, System.Runtime.InteropServices.TypeLibTypeAttribute(2), System.Runtime.InteropServices.ClassInterfaceAttribute(ClassInterfaceType.None), System.Runtime.InteropServices.GuidAttribute("B1AD1EA4-EC1B-4936-8E13-4C6DE4EB5482")]
     public class WMVProfilesClass : IWMVProfiles, WMVProfiles {
         
         /// <summary>
@@ -310,7 +308,7 @@ namespace SCREEN2VIDEOLib {
     ///Implements : _DScreen2Video
     ///Event interface : _DScreen2VideoEvents
     ///</summary>
-    [ComImport, System.Runtime.InteropServices.Guid("C1E943ED-5A44-4688-944C-9B7C3C82513B"), System.Runtime.InteropServices.TypeLibTypeAttribute(((System.Int16)(38))), System.Runtime.InteropServices.ClassInterfaceAttribute(ClassInterfaceType.None), System.Runtime.InteropServices.ComSourceInterfaces("SCREEN2VIDEOLib._DScreen2VideoEvents\0\0")]
+    [ComImport, System.Runtime.InteropServices.Guid("C1E943ED-5A44-4688-944C-9B7C3C82513B"), System.Runtime.InteropServices.TypeLibTypeAttribute(38), System.Runtime.InteropServices.ClassInterfaceAttribute(ClassInterfaceType.None), System.Runtime.InteropServices.ComSourceInterfaces("SCREEN2VIDEOLib._DScreen2VideoEvents\0\0")]
     public class Screen2VideoClass : _DScreen2Video, Screen2Video, _DScreen2VideoEvents_Event {
 
         /// <summary>
@@ -360,7 +358,7 @@ namespace SCREEN2VIDEOLib {
     /// <summary>
     ///Dispatch interface for Screen Capture control.
     ///</summary>
-    [ComImport, System.Runtime.InteropServices.TypeLibTypeAttribute(((System.Int16)(4112))), System.Runtime.InteropServices.InterfaceTypeAttribute(ComInterfaceType.InterfaceIsIDispatch), System.Runtime.InteropServices.GuidAttribute("F3D1AE81-4CFD-4BD4-9E08-53745AD6F97B")]
+    [ComImport, System.Runtime.InteropServices.TypeLibTypeAttribute(4112), System.Runtime.InteropServices.InterfaceTypeAttribute(ComInterfaceType.InterfaceIsIDispatch), System.Runtime.InteropServices.GuidAttribute("F3D1AE81-4CFD-4BD4-9E08-53745AD6F97B")]
     public interface _DScreen2Video {
         
         /// <summary>
