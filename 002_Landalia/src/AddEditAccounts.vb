@@ -98,7 +98,7 @@ Public Class AddEditAccounts
 
         ' The partner fields come from APPInfo, which the 2000 branch of TestConnection, run just
         ' above, fills.
-        If nws.ServerType = 2000 Then
+        If nws.ServerType = InfoList.ServerInfo.eServerType.sDotnetnuke Then
             name = APPInfo.APPName
             If txtaccountname.Text <> Nothing Then
                 name = txtaccountname.Text
@@ -132,31 +132,30 @@ Public Class AddEditAccounts
         Dim server As New Landalia.Library.InfoList.ServerInfo
         server.UserName = txtusername.Text
         server.Password = txtpassword.Text
-        Dim pr As New System.Windows.Forms.ProgressBar
 
         Select Case type
 
-            Case 1001
+            Case InfoList.ServerInfo.eServerType.sYoutube
 
                 Dim you As New UploadLibrary.YoutubeUpload
                 you.ServerInfo = server
                 connectioncorrect = you.AuthenticateYouTube
 
-            Case 1002
+            Case InfoList.ServerInfo.eServerType.sFacebook
 
-                Dim datat As New LoginFacebookWindow
-                datat.ShowDialog()
-                If datat.FacebookOAuthResult.IsSuccess Then
+                Dim loginWindow As New LoginFacebookWindow
+                loginWindow.ShowDialog()
+                If loginWindow.FacebookOAuthResult.IsSuccess Then
                     txtusername.Text = "Facebook Access code"
-                    txtpassword.Text = datat.FacebookOAuthResult.AccessToken
-                    datat.Dispose()
+                    txtpassword.Text = loginWindow.FacebookOAuthResult.AccessToken
+                    loginWindow.Dispose()
                     connectioncorrect = True
                 Else
-                    datat.Dispose()
+                    loginWindow.Dispose()
                     connectioncorrect = False
                 End If
 
-            Case 1003
+            Case InfoList.ServerInfo.eServerType.sVimeo
 
                 Dim vimeo As New UploadLibrary.VimeoUpload
                 Dim pin As String = vimeo.ShowPinNumber.TrimEnd
@@ -168,17 +167,17 @@ Public Class AddEditAccounts
                     connectioncorrect = True
                 End If
 
-            Case 1005
+            Case InfoList.ServerInfo.eServerType.sViddler
 
-                Dim vedler As New UploadLibrary.ViddlerUpload
-                connectioncorrect = vedler.GetAuthentification(server)
+                Dim viddler As New UploadLibrary.ViddlerUpload
+                connectioncorrect = viddler.GetAuthentification(server)
 
-            Case 1006
+            Case InfoList.ServerInfo.eServerType.sDailymotion
 
                 Dim dm As New UploadLibrary.DailyMotion
                 connectioncorrect = dm.GetAuthentification(server)
 
-            Case 1007
+            Case InfoList.ServerInfo.eServerType.sTwitter
 
                 Dim twter As New UploadLibrary.TwitterUpdate
 
@@ -191,7 +190,7 @@ Public Class AddEditAccounts
                     connectioncorrect = True
                 End If
 
-            Case 1009
+            Case InfoList.ServerInfo.eServerType.sBlipTV
 
                 Dim se As New Library.Software.Settings
                 Dim path As String = se.GetConfigPath & "landalia.mp4"
@@ -208,9 +207,9 @@ Public Class AddEditAccounts
                 ' A successful check leaves a real test video on the user's account.
                 If connectioncorrect Then MessageBox.Show("Landalia uploaded a test video to your Blip.TV account", "Landalia", MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
 
-            Case 2000
+            Case InfoList.ServerInfo.eServerType.sDotnetnuke
 
-                SharedValue.ServerType = 2000
+                SharedValue.ServerType = InfoList.ServerInfo.eServerType.sDotnetnuke
                 Dim mo As New APP
                 ' Needs a selected partner in txtapplist; Search selects the first result.
                 Dim l As ListItem = CType(txtapplist.SelectedItem, ListItem)
@@ -240,30 +239,30 @@ Public Class AddEditAccounts
         Reduire()
 
         Select Case technoinfo.Value
-            Case 1001
+            Case InfoList.ServerInfo.eServerType.sYoutube
                 txtusername.Enabled = True
                 txtpassword.Enabled = True
-            Case 1002
+            Case InfoList.ServerInfo.eServerType.sFacebook
                 ' These services fill the user name and token during sign-in, so the fields stay
                 ' locked.
                 txtusername.Enabled = False
                 txtpassword.Enabled = False
-            Case 1003
+            Case InfoList.ServerInfo.eServerType.sVimeo
                 txtusername.Enabled = False
                 txtpassword.Enabled = False
-            Case 1005
+            Case InfoList.ServerInfo.eServerType.sViddler
                 txtusername.Enabled = True
                 txtpassword.Enabled = True
-            Case 1006
+            Case InfoList.ServerInfo.eServerType.sDailymotion
                 txtusername.Enabled = True
                 txtpassword.Enabled = True
-            Case 1007
+            Case InfoList.ServerInfo.eServerType.sTwitter
                 txtusername.Enabled = False
                 txtpassword.Enabled = False
-            Case 1009
+            Case InfoList.ServerInfo.eServerType.sBlipTV
                 txtusername.Enabled = True
                 txtpassword.Enabled = True
-            Case 2000
+            Case InfoList.ServerInfo.eServerType.sDotnetnuke
                 txtusername.Enabled = True
                 txtpassword.Enabled = True
                 Agrandir()
@@ -292,7 +291,7 @@ Public Class AddEditAccounts
 
     End Sub
 
-    Private Sub LinkLabel1_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lkadvance.LinkClicked
+    Private Sub lkadvance_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lkadvance.LinkClicked
 
         ' Toggles between the last entry, which this assumes is the partner option, and index 1.
         ' The selection change then opens or closes the panel.

@@ -164,21 +164,21 @@ Partial Public Class Landalia2
     ''' <param name="file">Nom du fichier a ajouter dans la liste</param>
     Sub AddVideo(ByVal file As String)
         Dim finfo As New IO.FileInfo(file)
-        Dim dic As New AddVideo(file)
+        Dim videoDetails As New AddVideo(file)
 
         ' VideoInfo is replaced before validation, so a rejected file still drops the previously
         ' selected video's details.
         VideoInfo = New InfoList.VideoInfo
 
-        If IsValidFrameSize(dic.frame_size, file) = True Then
+        If IsValidFrameSize(videoDetails.frame_size, file) = True Then
 
             If IsValidFile(finfo) Then
                 With VideoInfo
                     .DateAdded = Now
-                    .Duration = GetDuration(dic.duration)  'value in seconde
-                    .VideoEnd = GetDuration(dic.duration)
-                    .FrameRate = dic.fps
-                    .FrameSize = dic.frame_size
+                    .Duration = GetDuration(videoDetails.duration)  'value in seconde
+                    .VideoEnd = GetDuration(videoDetails.duration)
+                    .FrameRate = videoDetails.fps
+                    .FrameSize = videoDetails.frame_size
 
                     .InputVideoName = finfo.Name
                     If finfo.DirectoryName.EndsWith("\") Then
@@ -193,7 +193,7 @@ Partial Public Class Landalia2
                     .UserID = SharedValue.UserID
                     .UserName = SharedValue.LandaliaUserName
 
-                    .VideoBitRate = dic.bitrate
+                    .VideoBitRate = videoDetails.bitrate
                     .VideoDescription = Path.GetFileNameWithoutExtension(finfo.Name)
 
                     ' For example, "my clip.avi" gives the keywords "my,clip".
@@ -205,9 +205,8 @@ Partial Public Class Landalia2
 
                     ' The thumbnail is built on a worker thread while the panels are switched on
                     ' here.
-                    Dim tmpsc As New ThreadStart(AddressOf PreparImage)
-                    Dim tmptTh As New Thread(tmpsc)
-                    tmptTh.Start()
+                    Dim thumbnailThread As New Thread(AddressOf PreparImage)
+                    thumbnailThread.Start()
                     PanelInfoVideo.Visible = True
                     PreviewPicture.Visible = True
                     Call GetImagePreview()
@@ -384,7 +383,6 @@ Partial Public Class Landalia2
         ' Load order matters. The config files must exist before settings are saved, and the
         ' defaults are written before OptionInfo is read back.
         VerifyFiles()
-        Dim gen As New Library.General
         SavePath()
         OpenFileDialog1.Filter = "Video File|*.mp4;*avi;*.mpg;*.mpeg;*.wmv;*.ts;*.mov;*.flv;*.vob;*.swf;"
         PanelInfoVideo.Visible = False
@@ -403,7 +401,6 @@ Partial Public Class Landalia2
         listcustomdestination.Items.Clear()
         Me.ListViewDestinations.SmallImageList = gen.GetImageList
         Me.listcustomdestination.SmallImageList = gen.GetImageList
-        Dim v1 As Boolean = False
         Dim li As New ListViewItem
         ' The two fixed entries use sCustomCode and sCustomCode + 1 as their type. Their last
         ' column holds that number, while saved servers hold their GUID there.
@@ -421,15 +418,15 @@ Partial Public Class Landalia2
 
         Dim sett As New Library.Software.Settings
         For Each s As InfoList.ServerInfo In sett.GetServers
-            Dim tmpV As New ListViewItem
-            tmpV.ImageIndex = GetImage(s.ServerType)
-            tmpV.SubItems.Add(s.ServerName)
-            tmpV.SubItems.Add(s.ServerGuid.ToString)
+            Dim serverItem As New ListViewItem
+            serverItem.ImageIndex = GetImage(s.ServerType)
+            serverItem.SubItems.Add(s.ServerName)
+            serverItem.SubItems.Add(s.ServerGuid.ToString)
             ' Types above 2000 go to the custom destination list.
             If s.ServerType > 2000 Then
-                Me.listcustomdestination.Items.Add(tmpV)
+                Me.listcustomdestination.Items.Add(serverItem)
             Else
-                Me.ListViewDestinations.Items.Add(tmpV)
+                Me.ListViewDestinations.Items.Add(serverItem)
             End If
         Next
     End Sub
@@ -438,21 +435,21 @@ Partial Public Class Landalia2
     ''' </summary>
     Private Function GetImage(ByVal ServerType As Integer) As Integer
         Select Case ServerType
-            Case InfoList.ServerInfo.eServerType.sDailymotion
-                Return 0
             Case InfoList.ServerInfo.eServerType.sYoutube
+                Return 0
+            Case InfoList.ServerInfo.eServerType.sFacebook
                 Return 1
             Case InfoList.ServerInfo.eServerType.sVimeo
                 Return 2
-            Case InfoList.ServerInfo.eServerType.sGoogleVideo
+            Case InfoList.ServerInfo.eServerType.sViddler
                 Return 3
-            Case InfoList.ServerInfo.eServerType.sFacebook
+            Case InfoList.ServerInfo.eServerType.sDailymotion
                 Return 8
-            Case InfoList.ServerInfo.eServerType.sYahoo
+            Case InfoList.ServerInfo.eServerType.sTwitter
                 Return 4
-            Case InfoList.ServerInfo.eServerType.sMyspaceVideo
+            Case InfoList.ServerInfo.eServerType.sBlipTV
                 Return 5
-            Case InfoList.ServerInfo.eServerType.sFTP
+            Case InfoList.ServerInfo.eServerType.sDotnetnuke
                 Return 6
             Case InfoList.ServerInfo.eServerType.sCustomCode
                 Return 9
@@ -520,8 +517,6 @@ Partial Public Class Landalia2
         Dim duration As Integer = 0
         Dim start As Integer = 0
         Dim finish As Integer = 0
-        duration = 0
-        finish = 0
         ' Duration holds the trimmed length once the clip is cut, so the bar's total is read from the file.
         duration = GetDuration(New AddVideo(VideoInfo.InputVideoPath & VideoInfo.InputVideoName).duration)
         start = VideoInfo.VideoStart

@@ -20,16 +20,13 @@ Partial Public Class Landalia2
         ProgressBar1.Value = 0
 
         Dim UploadResult As Boolean = False
-        Dim IsBorwser As Boolean = False
+        Dim UploadedToArchive As Boolean = False
 
         Try
 
-            Dim software As New Library.Software.Settings
-            Dim videolog As New Library.InfoList.VideoLogInfo
-
             Select Case ServerInfo.ServerType
 
-                Case 1001 'Youtube
+                Case InfoList.ServerInfo.eServerType.sYoutube
 
                     ' ServerType 1001 covers two destinations. This fixed GUID only changes the
                     ' status text; the upload path is the same.
@@ -59,25 +56,25 @@ Partial Public Class Landalia2
                             ' later loop would see TransfertComplete left over and exit at once.
                             SharedValue.VideoStatus = FTPStatus.WaitingProgress
                             If youtubeupload.UploadResult = False Then
-                                Dim errosr As New ErrorMessage
+                                Dim errormessage As New ErrorMessage
                                 ' Code 1000 marks a failed transfer after sign-in; code 1001 marks
                                 ' a failed sign-in, where no transfer was tried.
-                                errosr.strerror = "Error Sending video to " & ServerInfo.ServerName & " Code (1000)"
-                                errosr.lblerror.Text = "Error Sending video to " & ServerInfo.ServerName & " Code (1000)"
-                                errosr.Show()
+                                errormessage.strerror = "Error Sending video to " & ServerInfo.ServerName & " Code (1000)"
+                                errormessage.lblerror.Text = "Error Sending video to " & ServerInfo.ServerName & " Code (1000)"
+                                errormessage.Show()
                             End If
                         End If
 
                     Else
-                        Dim errosr As New ErrorMessage
-                        errosr.strerror = "Error Sending video to " & ServerInfo.ServerName & " Code (1001)"
-                        errosr.lblerror.Text = "Error Sending video to " & ServerInfo.ServerName & " Code (1001)"
-                        errosr.Show()
+                        Dim errormessage As New ErrorMessage
+                        errormessage.strerror = "Error Sending video to " & ServerInfo.ServerName & " Code (1001)"
+                        errormessage.lblerror.Text = "Error Sending video to " & ServerInfo.ServerName & " Code (1001)"
+                        errormessage.Show()
                     End If
 
                     General.UpdateTaskList(Me.progresslistview)
 
-                Case 1003 ' vimeo
+                Case InfoList.ServerInfo.eServerType.sVimeo
 
                     UpdateStatusLabel("Uploading video on Vimeo")
                     Dim vimeoupload As New Landalia.UploadLibrary.VimeoUpload
@@ -87,14 +84,14 @@ Partial Public Class Landalia2
                     Loop
                     SharedValue.VideoStatus = FTPStatus.WaitingProgress
                     If vimeoupload.UploadResult = False Then
-                        Dim errosr As New ErrorMessage
-                        errosr.strerror = "Error Sending video to " & ServerInfo.ServerName & " Code (1000)"
-                        errosr.lblerror.Text = "Error Sending video to " & ServerInfo.ServerName & " Code (1000)"
-                        errosr.Show()
+                        Dim errormessage As New ErrorMessage
+                        errormessage.strerror = "Error Sending video to " & ServerInfo.ServerName & " Code (1000)"
+                        errormessage.lblerror.Text = "Error Sending video to " & ServerInfo.ServerName & " Code (1000)"
+                        errormessage.Show()
                     End If
                     General.UpdateTaskList(Me.progresslistview)
 
-                Case 1005 'Viddler
+                Case InfoList.ServerInfo.eServerType.sViddler
 
                     UpdateStatusLabel("Uploading video to Viddler")
                     Dim viddlerupload As New Landalia.UploadLibrary.ViddlerUpload
@@ -106,27 +103,27 @@ Partial Public Class Landalia2
                             Loop
                             SharedValue.VideoStatus = FTPStatus.WaitingProgress
                             If viddlerupload.UploadResult = False Then
-                                Dim errosr As New ErrorMessage
-                                errosr.strerror = "Error Sending video to " & ServerInfo.ServerName & " Code (1000)"
-                                errosr.lblerror.Text = "Error Sending video to " & ServerInfo.ServerName & " Code (1000)"
-                                errosr.Show()
+                                Dim errormessage As New ErrorMessage
+                                errormessage.strerror = "Error Sending video to " & ServerInfo.ServerName & " Code (1000)"
+                                errormessage.lblerror.Text = "Error Sending video to " & ServerInfo.ServerName & " Code (1000)"
+                                errormessage.Show()
                             End If
                         Else
-                            Dim errosr As New ErrorMessage
-                            errosr.strerror = "Error Sending video to " & ServerInfo.ServerName & " Code (1000)"
-                            errosr.lblerror.Text = "Error Sending video to " & ServerInfo.ServerName & " Code (1000)"
-                            errosr.Show()
+                            Dim errormessage As New ErrorMessage
+                            errormessage.strerror = "Error Sending video to " & ServerInfo.ServerName & " Code (1000)"
+                            errormessage.lblerror.Text = "Error Sending video to " & ServerInfo.ServerName & " Code (1000)"
+                            errormessage.Show()
                         End If
                     Else
-                        Dim errosr As New ErrorMessage
-                        errosr.strerror = "Error Sending video to " & ServerInfo.ServerName & " Code (1001)"
-                        errosr.lblerror.Text = "Error Sending video to " & ServerInfo.ServerName & " Code (1001)"
-                        errosr.Show()
+                        Dim errormessage As New ErrorMessage
+                        errormessage.strerror = "Error Sending video to " & ServerInfo.ServerName & " Code (1001)"
+                        errormessage.lblerror.Text = "Error Sending video to " & ServerInfo.ServerName & " Code (1001)"
+                        errormessage.Show()
                     End If
 
                     General.UpdateTaskList(Me.progresslistview)
 
-                Case 1006 ' dailymotion
+                Case InfoList.ServerInfo.eServerType.sDailymotion
 
                     UpdateStatusLabel("Uploading video to Dailymotion")
                     Dim dailymotion As New Landalia.UploadLibrary.DailyMotion
@@ -139,26 +136,26 @@ Partial Public Class Landalia2
                             SharedValue.VideoStatus = FTPStatus.WaitingProgress
                         Else
                             If dailymotion.UploadResult = False Then
-                                Dim errosr As New ErrorMessage
-                                errosr.strerror = "Error Sending video to " & ServerInfo.ServerName & " Code (1000)"
-                                errosr.lblerror.Text = "Error Sending video to " & ServerInfo.ServerName & " Code (1000)"
-                                errosr.Show()
+                                Dim errormessage As New ErrorMessage
+                                errormessage.strerror = "Error Sending video to " & ServerInfo.ServerName & " Code (1000)"
+                                errormessage.lblerror.Text = "Error Sending video to " & ServerInfo.ServerName & " Code (1000)"
+                                errormessage.Show()
                             End If
                         End If
                     Else
-                        Dim errosr As New ErrorMessage
-                        errosr.strerror = "Error Sending video to " & ServerInfo.ServerName & " Code (1001)"
-                        errosr.lblerror.Text = "Error Sending video to " & ServerInfo.ServerName & " Code (1001)"
-                        errosr.Show()
+                        Dim errormessage As New ErrorMessage
+                        errormessage.strerror = "Error Sending video to " & ServerInfo.ServerName & " Code (1001)"
+                        errormessage.lblerror.Text = "Error Sending video to " & ServerInfo.ServerName & " Code (1001)"
+                        errormessage.Show()
                     End If
 
                     General.UpdateTaskList(Me.progresslistview)
 
                 ' These types upload nothing, but unlike 3000 and 3001 they still go on to the
                 ' archive step below.
-                Case 1007, 1008, 1004
+                Case InfoList.ServerInfo.eServerType.sTwitter, 1008, 1004
 
-                Case 1009 ' Blip.TV
+                Case InfoList.ServerInfo.eServerType.sBlipTV
 
                     UpdateStatusLabel("Uploading video to Blip.TV")
                     Dim bliptv As New Landalia.UploadLibrary.BlipUpload
@@ -172,15 +169,15 @@ Partial Public Class Landalia2
                         SharedValue.VideoStatus = FTPStatus.WaitingProgress
 
                         If bliptv.UploadResult = False Then
-                            Dim errosr As New ErrorMessage
-                            errosr.strerror = "Error Sending video to " & ServerInfo.ServerName & " Code (1000)"
-                            errosr.lblerror.Text = "Error Sending video to " & ServerInfo.ServerName & " Code (1000)"
-                            errosr.Show()
+                            Dim errormessage As New ErrorMessage
+                            errormessage.strerror = "Error Sending video to " & ServerInfo.ServerName & " Code (1000)"
+                            errormessage.lblerror.Text = "Error Sending video to " & ServerInfo.ServerName & " Code (1000)"
+                            errormessage.Show()
                         End If
                     End If
                     General.UpdateTaskList(Me.progresslistview)
 
-                Case 2000
+                Case InfoList.ServerInfo.eServerType.sDotnetnuke
 
                     UpdateStatusLabel("Uploading video to Dotnetnuke web site")
                     Dim dotnetnuke As New Landalia.UploadLibrary.DotnetnukeUpload
@@ -195,26 +192,26 @@ Partial Public Class Landalia2
                             SharedValue.VideoStatus = FTPStatus.WaitingProgress
 
                             If dotnetnuke.UploadResult = False Then
-                                Dim errosr As New ErrorMessage
+                                Dim errormessage As New ErrorMessage
                                 ' strerror carries APPID and APPName for the log while the visible
                                 ' label keeps the short message.
-                                errosr.strerror = "Error Sending video to " & ServerInfo.ServerName & "Code (1000) " & ServerInfo.APPID.ToString & " " & ServerInfo.APPName
-                                errosr.lblerror.Text = "Error Sending video to " & ServerInfo.ServerName & " Code (1000)"
-                                errosr.Show()
+                                errormessage.strerror = "Error Sending video to " & ServerInfo.ServerName & "Code (1000) " & ServerInfo.APPID.ToString & " " & ServerInfo.APPName
+                                errormessage.lblerror.Text = "Error Sending video to " & ServerInfo.ServerName & " Code (1000)"
+                                errormessage.Show()
                             End If
                         End If
                     Else
 
-                        Dim errosr As New ErrorMessage
-                        errosr.strerror = "Error Sending video to " & ServerInfo.ServerName & "Code (1001) " & ServerInfo.APPID.ToString & " " & ServerInfo.APPName
-                        errosr.lblerror.Text = "Error Sending video to " & ServerInfo.ServerName & " Code (1001)"
-                        errosr.Show()
+                        Dim errormessage As New ErrorMessage
+                        errormessage.strerror = "Error Sending video to " & ServerInfo.ServerName & "Code (1001) " & ServerInfo.APPID.ToString & " " & ServerInfo.APPName
+                        errormessage.lblerror.Text = "Error Sending video to " & ServerInfo.ServerName & " Code (1001)"
+                        errormessage.Show()
                     End If
                     General.UpdateTaskList(Me.progresslistview)
 
-                Case 3000 ' send by email
+                Case InfoList.ServerInfo.eServerType.sCustomCode ' send by email
 
-                    IsBorwser = True
+                    UploadedToArchive = True
                     Dim emailupload As New Landalia.UploadLibrary.LandaliaServerUpload
                     If emailupload.AuthenticateArchiveServer(videoinfo) Then
                         UpdateStatusLabel("Uploading video for email")
@@ -226,9 +223,9 @@ Partial Public Class Landalia2
                     End If
                     General.UpdateTaskList(Me.progresslistview)
 
-                Case 3001 ' embed code only
+                Case InfoList.ServerInfo.eServerType.sCustomCode + 1 ' embed code only
 
-                    IsBorwser = True
+                    UploadedToArchive = True
                     Dim embedupload As New Landalia.UploadLibrary.LandaliaServerUpload
                     If embedupload.AuthenticateArchiveServer(videoinfo) Then
                         UpdateStatusLabel("Uploading video for embed code")
@@ -243,9 +240,9 @@ Partial Public Class Landalia2
                 Case Else
             End Select
 
-            ' Destinations 3000 and 3001 already upload to the archive server, so IsBorwser skips
+            ' Destinations 3000 and 3001 already upload to the archive server, so UploadedToArchive skips
             ' the second archive upload below for them.
-            If Not IsBorwser Then
+            If Not UploadedToArchive Then
 
                 ' A cancel during the destination upload stops here, before archiving and before
                 ' "Upload Finished" is shown.
@@ -279,11 +276,7 @@ Partial Public Class Landalia2
 
             ' Busy wait of 4 seconds with DoEvents keeps "Upload Finished" on screen while the
             ' form stays responsive.
-            Dim _time As DateTime
-
-            _time = Now
-            Dim successtime As DateTime = _time.AddSeconds(4)
-            ' pause for 4 seconds
+            Dim successtime As DateTime = Now.AddSeconds(4)
             Do While successtime > Now
 
                 Application.DoEvents()
@@ -374,7 +367,6 @@ Partial Public Class Landalia2
 
     Private Sub SendNotification(ByVal videoinfo As Library.InfoList.VideoInfo)
 
-        Dim software As New Library.Software.Settings
         ' Send NOtification on Landalia server
         Dim notifyvideo As New Library.InfoList.NotificationInfo
 
@@ -470,18 +462,18 @@ Partial Public Class Landalia2
 
     End Sub
 
-    Private Sub Showlogin(ByVal vig As LandaliaLabel)
+    Private Sub Showlogin(ByVal statusLabel As LandaliaLabel)
 
-        vig.LabelText = "Welcome " & SharedValue.DisplayName & " you are connected"
+        statusLabel.LabelText = "Welcome " & SharedValue.DisplayName & " you are connected"
 
         Dim g As Graphics = Me.CreateGraphics()
-        Dim size As SizeF = g.MeasureString(vig.LabelText, New Font("Tahoma", 10))
+        Dim size As SizeF = g.MeasureString(statusLabel.LabelText, New Font("Tahoma", 10))
         g.Dispose()
 
         ' The label is the text width plus 20 and is right-aligned so it ends at x = 760; for text
         ' 200 px wide, Width is 220 and x is 560.
-        vig.Width = CType(size.Width + 20, Integer)
-        vig.Location = New Point(CType(660 - size.Width + 100, Integer), 0)
+        statusLabel.Width = CType(size.Width + 20, Integer)
+        statusLabel.Location = New Point(CType(660 - size.Width + 100, Integer), 0)
 
     End Sub
 
@@ -577,9 +569,9 @@ Partial Public Class Landalia2
             Select Case Type
                 Case "3000" ' Archive Server - Landalia
                     If Library.SharedValue.UserID = -1 Then
-                        Dim resultt As DialogResult = MessageBox.Show("You must be connected to Landalia servers to send a video by email." & vbNewLine & "Do you want to connect now?", "Connect to Landalia server's", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
+                        Dim result As DialogResult = MessageBox.Show("You must be connected to Landalia servers to send a video by email." & vbNewLine & "Do you want to connect now?", "Connect to Landalia server's", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
 
-                        If resultt = Windows.Forms.DialogResult.Yes Then
+                        If result = Windows.Forms.DialogResult.Yes Then
                             Dim loginform As New LoginFacebook
                             loginform.ShowDialog()
                             loginform.Dispose()
@@ -705,21 +697,15 @@ Partial Public Class Landalia2
     End Sub
 
     Private Sub btnaddaccount_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnaddaccount.Click
-        Dim root2 As New Form
-        Dim dd As New Landalia.Options(True)
-
-        root2 = Me
-        dd.Parent = root2.MdiParent
-        dd.ShowDialog()
+        Dim preference As New Landalia.Options(True)
+        preference.Parent = Me.MdiParent
+        preference.ShowDialog()
         LoadServers()
     End Sub
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
-        Dim root2 As New Form
-        Dim dd As New Landalia.Options(True)
-
-        root2 = Me
-        dd.Parent = root2.MdiParent
-        dd.ShowDialog()
+        Dim preference As New Landalia.Options(True)
+        preference.Parent = Me.MdiParent
+        preference.ShowDialog()
         LoadServers()
     End Sub
 
@@ -727,7 +713,7 @@ Partial Public Class Landalia2
         AddFiles()
     End Sub
 
-    Private Sub PictureBox6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles webcambutton2.Click
+    Private Sub webcambutton2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles webcambutton2.Click
         StartWebcam()
     End Sub
 

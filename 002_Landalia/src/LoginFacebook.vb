@@ -14,10 +14,8 @@ Public Class LoginFacebook
 
     Private Sub StartLoginProcess()
         If facebooklist.Items.Count = 0 Then
-            Dim frm As New Form
             Dim set_option As New Options(True)
-            frm = Landalia2
-            set_option.Parent = frm.MdiParent
+            set_option.Parent = Landalia2.MdiParent
             set_option.ShowDialog()
             ' The list was empty, so reloading picks up an account added in the options without
             ' duplicating entries.
@@ -77,11 +75,10 @@ Public Class LoginFacebook
     End Sub
 
     Private Sub LoadFacebookServers()
-        Dim tools As New Library.General
         Dim setting As New Library.Software.Settings
         For Each j As Library.InfoList.ServerInfo In setting.GetServers
-            ' Only entries with ServerType 1002 are listed.
-            If (j.ServerType = 1002) Then
+            ' Only Facebook entries are listed.
+            If (j.ServerType = Library.InfoList.ServerInfo.eServerType.sFacebook) Then
                 Dim item As New System.Web.UI.WebControls.ListItem
                 item.Text = j.ServerName
                 item.Value = j.ServerGuid.ToString
@@ -114,15 +111,15 @@ Public Class LoginFacebook
     End Sub
 
 #Region "show login"
-    Private Sub Showlogin(ByVal vig As LandaliaLabel)
-        vig.LabelText = "Welcome " + Library.SharedValue.DisplayName + " you are connected"
+    Private Sub Showlogin(ByVal statusLabel As LandaliaLabel)
+        statusLabel.LabelText = "Welcome " + Library.SharedValue.DisplayName + " you are connected"
         Dim gra As Graphics = Me.CreateGraphics()
-        Dim textSize As SizeF = gra.MeasureString(vig.LabelText, New Font("Tahoma", 10))
+        Dim textSize As SizeF = gra.MeasureString(statusLabel.LabelText, New Font("Tahoma", 10))
         gra.Dispose()
-        vig.Width = textSize.Width + 20
+        statusLabel.Width = textSize.Width + 20
         ' The right edge always lands at 780. For a 200-pixel text, x = 660 - 200 + 100 = 560 and
         ' the width is 220, so it ends at 780.
-        vig.Location = New Point((660 - textSize.Width) + 100, 0)
+        statusLabel.Location = New Point((660 - textSize.Width) + 100, 0)
     End Sub
 #End Region
 End Class

@@ -116,15 +116,13 @@ Public Class Options
     ''' to Integer on return.
     ''' </summary>
     Private Function GetWatermarkDisplay() As Integer
-        Dim webcontrollist As Web.UI.WebControls.ListItem = txtdisplaytype.SelectedItem
-        Dim result As String = webcontrollist.Value
-        Return webcontrollist.Value
+        Dim selectedItem As Web.UI.WebControls.ListItem = txtdisplaytype.SelectedItem
+        Return selectedItem.Value
     End Function
 
     Private Function GetWatermarkType() As Integer
-        Dim webcontrollist As Web.UI.WebControls.ListItem = watermarktype.SelectedItem
-        Dim result As String = webcontrollist.Value
-        Return webcontrollist.Value
+        Dim selectedItem As Web.UI.WebControls.ListItem = watermarktype.SelectedItem
+        Return selectedItem.Value
     End Function
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
@@ -135,34 +133,34 @@ Public Class Options
     End Sub
 
     ''' <summary>
-    ''' The index of the item whose Value equals strint is selected. An unknown value falls back to
+    ''' The item whose Value equals the given value is selected. An unknown value falls back to
     ''' index 0, for example 5 gives "No Watermark".
     ''' </summary>
-    Private Sub SelectWatermarkType(ByVal strint As Integer)
-        Dim listvalue As Integer = 0
+    Private Sub SelectWatermarkType(ByVal value As Integer)
+        Dim index As Integer = 0
         Dim count As Integer = 0
-        For Each webcontrollist As Web.UI.WebControls.ListItem In watermarktype.Items
-            If strint = CInt(webcontrollist.Value) Then
-                listvalue = count
+        For Each item As Web.UI.WebControls.ListItem In watermarktype.Items
+            If value = CInt(item.Value) Then
+                index = count
             End If
             count += 1
         Next
-        watermarktype.SelectedIndex = listvalue
+        watermarktype.SelectedIndex = index
     End Sub
     ''' <summary>
     ''' This has the same rule as SelectWatermarkType, but against the position list: an unknown
     ''' value selects "Top, Left".
     ''' </summary>
-    Private Sub SelectWatermarkDisplay(ByVal strint As Integer)
-        Dim listvalue As Integer = 0
+    Private Sub SelectWatermarkDisplay(ByVal value As Integer)
+        Dim index As Integer = 0
         Dim count As Integer = 0
-        For Each webcontrollist As Web.UI.WebControls.ListItem In txtdisplaytype.Items
-            If strint = CInt(webcontrollist.Value) Then
-                listvalue = count
+        For Each item As Web.UI.WebControls.ListItem In txtdisplaytype.Items
+            If value = CInt(item.Value) Then
+                index = count
             End If
             count += 1
         Next
-        txtdisplaytype.SelectedIndex = listvalue
+        txtdisplaytype.SelectedIndex = index
     End Sub
 
     Private Sub Save()
@@ -306,8 +304,7 @@ Public Class Options
     Private Sub LoadServers()
         listboxserverlist.Items.Clear()
         Dim _general As New Library.General
-        Dim serverimages As ImageList = _general.GetImageList
-        listboxserverlist.SmallImageList = serverimages
+        listboxserverlist.SmallImageList = _general.GetImageList
         Dim _setting As New Library.Software.Settings
         For Each _ServerInfo As Library.InfoList.ServerInfo In _setting.GetAllServers
             Dim serveritem As New ListViewItem
@@ -327,21 +324,21 @@ Public Class Options
     ''' </summary>
     Private Function GetImage(ByVal ServerType As Integer) As Integer
         Select Case ServerType
-            Case 1001
+            Case InfoList.ServerInfo.eServerType.sYoutube
                 Return 0
-            Case 1002
+            Case InfoList.ServerInfo.eServerType.sFacebook
                 Return 1
-            Case 1003
+            Case InfoList.ServerInfo.eServerType.sVimeo
                 Return 2
-            Case 1005
+            Case InfoList.ServerInfo.eServerType.sViddler
                 Return 3
-            Case 1006
+            Case InfoList.ServerInfo.eServerType.sDailymotion
                 Return 8
-            Case 1007
+            Case InfoList.ServerInfo.eServerType.sTwitter
                 Return 4
-            Case 1009
+            Case InfoList.ServerInfo.eServerType.sBlipTV
                 Return 5
-            Case 2000
+            Case InfoList.ServerInfo.eServerType.sDotnetnuke
                 Return 6
             Case Else
                 Return 7
@@ -454,7 +451,7 @@ Public Class Options
             PanelServers.Visible = False
         End If
         ' This runs in Shown rather than Load because it needs OptionInfo, which Load fills. For a
-        ' new account it waits until the modal add dialog below is closed.
+        ' new account it waits until the modal add dialog above is closed.
         LoadVideoAndAudioOptions()
 
 
@@ -529,8 +526,8 @@ Public Class Options
             MSPCMCompressioncounter = 0
             selectdefault = False
             audiocompressioncounter = 0
-            For audiocompression As Integer = 0 To AxScreen2Video1.VideoCompressors.Count
-                Dim videocompressorname As String = AxScreen2Video1.VideoCompressors.FindVideoCompressorName(audiocompression)
+            For videocompression As Integer = 0 To AxScreen2Video1.VideoCompressors.Count
+                Dim videocompressorname As String = AxScreen2Video1.VideoCompressors.FindVideoCompressorName(videocompression)
                 If Not (videocompressorname = Nothing) Then
                     cbvideocompression.Items.Add(videocompressorname)
 

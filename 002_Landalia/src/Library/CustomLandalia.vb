@@ -20,24 +20,24 @@ Namespace Library
             Select Case SharedValue.CustomVersion
                 Case 1000
                     'landalia
-                    technolist.Items.Add(New ListItem("Youtube", 1001))
-                    technolist.Items.Add(New ListItem("Facebook", 1002))
-                    technolist.Items.Add(New ListItem("Vimeo", 1003))
-                    technolist.Items.Add(New ListItem("Viddler", 1005))
-                    technolist.Items.Add(New ListItem("Dailymotion", 1006))
-                    technolist.Items.Add(New ListItem("Blip.tv", 1009))
-                    technolist.Items.Add(New ListItem("Search for other available websites", 2000))
+                    technolist.Items.Add(New ListItem("Youtube", InfoList.ServerInfo.eServerType.sYoutube))
+                    technolist.Items.Add(New ListItem("Facebook", InfoList.ServerInfo.eServerType.sFacebook))
+                    technolist.Items.Add(New ListItem("Vimeo", InfoList.ServerInfo.eServerType.sVimeo))
+                    technolist.Items.Add(New ListItem("Viddler", InfoList.ServerInfo.eServerType.sViddler))
+                    technolist.Items.Add(New ListItem("Dailymotion", InfoList.ServerInfo.eServerType.sDailymotion))
+                    technolist.Items.Add(New ListItem("Blip.tv", InfoList.ServerInfo.eServerType.sBlipTV))
+                    technolist.Items.Add(New ListItem("Search for other available websites", InfoList.ServerInfo.eServerType.sDotnetnuke))
                     ' The index is zero-based, so 1 selects the Facebook entry, not Youtube.
                     ' Inserting an item before it changes which site starts selected.
                     technolist.SelectedIndex = 1
                 Case Else
-                    technolist.Items.Add(New ListItem("Youtube", 1001))
-                    technolist.Items.Add(New ListItem("Facebook", 1002))
-                    technolist.Items.Add(New ListItem("Vimeo", 1003))
-                    technolist.Items.Add(New ListItem("Viddler", 1005))
-                    technolist.Items.Add(New ListItem("Dailymotion", 1006))
-                    technolist.Items.Add(New ListItem("Blip.tv", 1009))
-                    technolist.Items.Add(New ListItem("Search for other available websites", 2000))
+                    technolist.Items.Add(New ListItem("Youtube", InfoList.ServerInfo.eServerType.sYoutube))
+                    technolist.Items.Add(New ListItem("Facebook", InfoList.ServerInfo.eServerType.sFacebook))
+                    technolist.Items.Add(New ListItem("Vimeo", InfoList.ServerInfo.eServerType.sVimeo))
+                    technolist.Items.Add(New ListItem("Viddler", InfoList.ServerInfo.eServerType.sViddler))
+                    technolist.Items.Add(New ListItem("Dailymotion", InfoList.ServerInfo.eServerType.sDailymotion))
+                    technolist.Items.Add(New ListItem("Blip.tv", InfoList.ServerInfo.eServerType.sBlipTV))
+                    technolist.Items.Add(New ListItem("Search for other available websites", InfoList.ServerInfo.eServerType.sDotnetnuke))
                     technolist.SelectedIndex = 1
             End Select
         End Sub

@@ -31,7 +31,7 @@ Public Class General
                     If progresslistview.Items(item.Index).SubItems(1).Text = "Finished" Then
                         item.ImageIndex = 2
                     Else
-                        item.ImageIndex = 1
+                        item.ImageIndex = ImageType.Working
                     End If
                     item.EnsureVisible()
                     progresslistview.Refresh()
@@ -60,26 +60,24 @@ Public Class General
         End Try
     End Sub
     Public Shared Function GetVersion(ByVal version As String) As String
-        Dim final As String = ""
-        final = version.Split("."c)(0) & "." & version.Split("."c)(1)
-        Return final
+        Return version.Split("."c)(0) & "." & version.Split("."c)(1)
     End Function
     Public Function GetPresetText(ByVal ServerType As Integer, Optional ByVal APPName As String = "") As String
         Dim presettext As String = ""
         Select Case ServerType
-            Case 1001
+            Case InfoList.ServerInfo.eServerType.sYoutube
                 presettext = "Youtube - "
-            Case 1002
+            Case InfoList.ServerInfo.eServerType.sFacebook
                 presettext = "Facebook - "
-            Case 1003
+            Case InfoList.ServerInfo.eServerType.sVimeo
                 presettext = "Vimeo - "
-            Case 1005
+            Case InfoList.ServerInfo.eServerType.sViddler
                 presettext = "Viddler - "
-            Case 1007
+            Case InfoList.ServerInfo.eServerType.sTwitter
                 presettext = "Twitter - "
-            Case 1009
+            Case InfoList.ServerInfo.eServerType.sBlipTV
                 presettext = "Blip.TV - "
-            Case 2000
+            Case InfoList.ServerInfo.eServerType.sDotnetnuke
                 ' In VB an empty string equals Nothing, so "" also yields "|". Server types not
                 ' listed return "".
                 If APPName = Nothing Then
@@ -259,19 +257,19 @@ Public Class General
     Public Shared Sub SelectCountry(ByVal country As String, ByVal txtcountry As ComboBox)
         Dim index As Integer = 0
         Dim Canadaindex As Integer = 0
-        Dim notfind As Boolean = False
-        ' The items must be ListItem, or the cast throws. notfind is True when a match was found.
+        Dim found As Boolean = False
+        ' The items must be ListItem, or the cast throws.
         For Each item As ListItem In txtcountry.Items
             If item.Value = "CA" Then
                 Canadaindex = index
             End If
             If country = item.Value Then
-                notfind = True
+                found = True
                 Exit For
             End If
             index += 1
         Next
-        If notfind Then
+        If found Then
             txtcountry.SelectedIndex = index
         Else
             ' The fallback is the "CA" entry. If there is none, index 0 is used.
@@ -280,15 +278,15 @@ Public Class General
     End Sub
     Public Shared Sub SelectRegion(ByVal region As String, ByVal txtregion As ComboBox)
         Dim index As Integer = 0
-        Dim notfind As Boolean = False
+        Dim found As Boolean = False
         For Each item As ListItem In txtregion.Items
             If region = item.Value Then
-                notfind = True
+                found = True
                 Exit For
             End If
             index += 1
         Next
-        If notfind Then
+        If found Then
             txtregion.SelectedIndex = index
         Else
             ' With no match the first item is chosen. An empty list leaves the selection

@@ -138,7 +138,7 @@ Namespace Library.Software
             server.AutoArchive = False
             server.ModDate = Now
             server.Password = "YOUR_PASSWORD"
-            server.ServerType = 1001
+            server.ServerType = InfoList.ServerInfo.eServerType.sYoutube
             server.UserName = "demo_account"
             Return server
         End Function
@@ -293,7 +293,7 @@ Namespace Library.Software
         Function GetAPPPath() As String
             Dim Config As InfoList.ConfigInfo = GetConfig()
             Dim result As String = Config.Path
-            If result.EndsWith("\") Then Else result &= "\"
+            If Not result.EndsWith("\") Then result &= "\"
             Return result
         End Function
         Function GetConfigPath() As String
@@ -309,8 +309,7 @@ Namespace Library.Software
         End Function
         Sub SaveUser(ByVal userinfo As InfoList.UserInfo)
             Try
-                Dim Settings As New Settings
-                Dim ConfigFile As String = Settings.GetConfigPath() & "options"
+                Dim ConfigFile As String = GetConfigPath() & "options"
                 Dim MyXml As New Chilkat.Xml
                 MyXml.LoadXmlFile(ConfigFile)
                 MyXml.FirstChild2()
@@ -399,10 +398,8 @@ Namespace Library.Software
         End Sub
         Function GetUser() As InfoList.UserInfo
             Dim userinfo As New InfoList.UserInfo
-            Dim AllreadyExist As Boolean = False
             Try
-                Dim Settings As New Settings
-                Dim ConfigFile As String = Settings.GetConfigPath() & "options"
+                Dim ConfigFile As String = GetConfigPath() & "options"
                 Dim MyXml As New Chilkat.Xml
                 MyXml.LoadXmlFile(ConfigFile)
                 MyXml.FirstChild2()
@@ -410,8 +407,7 @@ Namespace Library.Software
                 While Not MyXml Is Nothing
                     Dim MyXml2 As New Chilkat.Xml
                     MyXml2 = MyXml.GetChildWithTag("UserName")
-                    Dim CheckString As String = General.SaveString(My.User.Name)
-                    If MyXml2.Content = CheckString Then
+                    If MyXml2.Content = General.SaveString(My.User.Name) Then
 
                         userinfo.UserName = General.GetString(MyXml2.Content)
                         MyXml2 = MyXml.GetChildWithTag("Password")
@@ -470,10 +466,8 @@ Namespace Library.Software
         End Function
         Function GetUserByuserID(ByVal userid As Integer) As InfoList.UserInfo
             Dim userinfo As New InfoList.UserInfo
-            Dim AllreadyExist As Boolean = False
             Try
-                Dim Settings As New Settings
-                Dim ConfigFile As String = Settings.GetConfigPath() & "options"
+                Dim ConfigFile As String = GetConfigPath() & "options"
                 Dim MyXml As New Chilkat.Xml
                 MyXml.LoadXmlFile(ConfigFile)
                 MyXml.FirstChild2()
@@ -659,11 +653,11 @@ Namespace Library.Software
             Dim Server As New InfoList.ServerInfo
             Select Case ServerGUIDID
                 Case "00000000-0000-0000-0000-222222222222"
-                    Server.ServerType = 3000
+                    Server.ServerType = InfoList.ServerInfo.eServerType.sCustomCode
                     Server.APPName = "Email Video"
                     Server.ServerName = "Email Video"
                 Case "00000000-0000-0000-0000-333333333333"
-                    Server.ServerType = 3001
+                    Server.ServerType = InfoList.ServerInfo.eServerType.sCustomCode + 1
                     Server.APPName = "Get embed code"
                     Server.ServerName = "Get embed code"
 
@@ -690,7 +684,6 @@ Namespace Library.Software
                 If MyXml2.Content = General.SaveString(My.User.Name) Then
                     If MyXml.HasChildWithTag("Servers") = False Then MyXml.NewChild("Servers", "")
                     MyXml2 = MyXml.GetChildWithTag("Servers")
-                    Dim Foundit As Boolean = False
                     If MyXml2.HasChildWithTag("Server") = False Then Exit While
                     MyXml2 = MyXml2.GetChildWithTag("Server")
                     While Not MyXml2 Is Nothing
@@ -790,7 +783,6 @@ Namespace Library.Software
                 If MyXml2.Content = General.SaveString(My.User.Name) Then
                     If MyXml.HasChildWithTag("Servers") = False Then MyXml.NewChild("Servers", "")
                     MyXml2 = MyXml.GetChildWithTag("Servers")
-                    Dim Foundit As Boolean = False
                     If MyXml2.HasChildWithTag("Server") = False Then Exit While
                     MyXml2 = MyXml2.GetChildWithTag("Server")
                     While Not MyXml2 Is Nothing
@@ -865,7 +857,7 @@ Namespace Library.Software
                         Else
                             NewServerInfo.UserName = General.GetString(MyXml3.Content)
                         End If
-                        If NewServerInfo.ServerType = 1007 Then
+                        If NewServerInfo.ServerType = InfoList.ServerInfo.eServerType.sTwitter Then
                             Serverlist.Add(NewServerInfo)
                         End If
                         MyXml2 = MyXml2.NextSibling()
@@ -890,7 +882,6 @@ Namespace Library.Software
                 If MyXml2.Content = General.SaveString(My.User.Name) Then
                     If MyXml.HasChildWithTag("Servers") = False Then MyXml.NewChild("Servers", "")
                     MyXml2 = MyXml.GetChildWithTag("Servers")
-                    Dim Foundit As Boolean = False
                     If MyXml2.HasChildWithTag("Server") = False Then Exit While
                     MyXml2 = MyXml2.GetChildWithTag("Server")
                     While Not MyXml2 Is Nothing
@@ -964,7 +955,7 @@ Namespace Library.Software
                         Else
                             NewServerInfo.UserName = General.GetString(MyXml3.Content)
                         End If
-                        If NewServerInfo.ServerType > 1000 And Not NewServerInfo.ServerType = 1007 Then
+                        If NewServerInfo.ServerType > 1000 And Not NewServerInfo.ServerType = InfoList.ServerInfo.eServerType.sTwitter Then
                             Serverlist.Add(NewServerInfo)
                         End If
                         MyXml2 = MyXml2.NextSibling()
@@ -988,7 +979,6 @@ Namespace Library.Software
                 If MyXml2.Content = General.SaveString(My.User.Name) Then
                     If MyXml.HasChildWithTag("Servers") = False Then MyXml.NewChild("Servers", "")
                     MyXml2 = MyXml.GetChildWithTag("Servers")
-                    Dim Foundit As Boolean = False
                     If MyXml2.HasChildWithTag("Server") = False Then Exit While
                     MyXml2 = MyXml2.GetChildWithTag("Server")
                     While Not MyXml2 Is Nothing
@@ -1085,7 +1075,6 @@ Namespace Library.Software
                     If MyXml2.Content = General.SaveString(My.User.Name) Then
                         If MyXml.HasChildWithTag("Servers") = False Then MyXml.NewChild("Servers", "")
                         MyXml2 = MyXml.GetChildWithTag("Servers")
-                        Dim Foundit As Boolean = False
                         If MyXml2.HasChildWithTag("Server") = False Then Exit While
                         MyXml2 = MyXml2.GetChildWithTag("Server")
                         While Not MyXml2 Is Nothing
@@ -1395,7 +1384,6 @@ Namespace Library.Software
         End Function
         Sub DeleteVideoLogInfoForPopup(ByVal loginfo As InfoList.VideoLogInfo)
             Try
-                Dim General As New General
                 Dim logfile = GetConfigPath() & "PopupLogs"
                 Dim MyXml As New Chilkat.Xml
                 MyXml.LoadXmlFile(logfile)
@@ -1410,7 +1398,6 @@ Namespace Library.Software
         End Sub
         Sub DeleteVideoLogInfo(ByVal loginfo As InfoList.VideoLogInfo)
             Try
-                Dim General As New General
                 Dim logfile = GetConfigPath() & "Logs"
                 Dim MyXml As New Chilkat.Xml
                 MyXml.LoadXmlFile(logfile)
@@ -1427,10 +1414,8 @@ Namespace Library.Software
             Dim http As New Chilkat.Http()
             http.UnlockComponent(UnlockCode.GetHTTPUnlockCode)
             Try
-                Dim Settings As New Settings
-                Dim ConfigFile = Settings.GetConfigPath() & "Notifications"
+                Dim ConfigFile = GetConfigPath() & "Notifications"
                 Dim General As New General
-                Dim AllreadyExist As Boolean = False
                 Dim MyXml As New Chilkat.Xml
                 MyXml.LoadXmlFile(ConfigFile)
 
@@ -1511,8 +1496,7 @@ Namespace Library.Software
 
         Sub SaveConfigVersion(ByVal Config As InfoList.ConfigInfo)
             Try
-                Dim Settings As New Settings
-                Dim ConfigFile = Settings.GetConfigPath() & "Config"
+                Dim ConfigFile = GetConfigPath() & "Config"
                 Dim MyXml As New Chilkat.Xml
                 MyXml.LoadXmlFile(ConfigFile)
 
@@ -1542,8 +1526,7 @@ Namespace Library.Software
         End Sub
         Sub SaveConfigPath(ByVal Config As InfoList.ConfigInfo)
             Try
-                Dim Settings As New Settings
-                Dim ConfigFile = Settings.GetConfigPath() & "Config"
+                Dim ConfigFile = GetConfigPath() & "Config"
                 Dim MyXml As New Chilkat.Xml
                 MyXml.LoadXmlFile(ConfigFile)
 
@@ -1573,8 +1556,7 @@ Namespace Library.Software
         End Sub
         Sub SaveConfigLatestVersion(ByVal Config As InfoList.ConfigInfo)
             Try
-                Dim Settings As New Settings
-                Dim ConfigFile = Settings.GetConfigPath() & "Config"
+                Dim ConfigFile = GetConfigPath() & "Config"
                 Dim MyXml As New Chilkat.Xml
                 MyXml.LoadXmlFile(ConfigFile)
 
@@ -1611,7 +1593,6 @@ Namespace Library.Software
             End Try
         End Sub
         Function GetConfig() As InfoList.ConfigInfo
-            Dim General As New General
             Dim ConfigFile = GetConfigPath() & "Config"
             Dim Config As New InfoList.ConfigInfo
             Dim MyXml As New Chilkat.Xml
