@@ -1,5 +1,5 @@
 ''' <summary>
-''' Error window of the other jobs: lblerror holds the short text and strerror the full detail,
+''' Error window of the other forms: lblerror holds the short text and strerror the full detail,
 ''' which Details shows.
 ''' </summary>
 Public Class ErrorMessage

@@ -4,18 +4,15 @@ Partial Public Class Landalia2
     Inherits System.Windows.Forms.Form
 
     Private Sub cancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cancel.Click
-        Dim Response As Boolean
-        Response = (MessageBox.Show("Are you sure you want to cancel?", "Cancel this action", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes)
-        If Response = True Then
+        If MessageBox.Show("Are you sure you want to cancel?", "Cancel this action", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
             ProgressBar1.Style = ProgressBarStyle.Marquee
             SharedValue.UserCancel = True
-            SharedValue.VideoStatus = 1
+            SharedValue.VideoStatus = FTPStatus.TransfertComplete
             cancel.Enabled = False
             UpdateStatusLabel("Cancelling...")
             General.UpdateTaskListCancelAction(progresslistview)
             KillFFMpeg()
-            Dim dtNow As DateTime = Now
-            Dim future As DateTime = dtNow.AddSeconds(4)
+            Dim future As DateTime = Now.AddSeconds(4)
             ' Waits four seconds while still pumping window messages, so the form keeps repainting
             ' and responding before UploadFinishedProcess runs.
             While (future > Now)

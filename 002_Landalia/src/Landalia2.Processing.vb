@@ -55,14 +55,9 @@ Partial Public Class Landalia2
             process.WaitForExit()
             process.Dispose()
 
-            Dim settingsinfo As New Settings
             If New FileInfo(thumbnailfileName).Exists Then
-                ' VideoInfo keeps its own clone, so reassigning myimage below does not change the
-                ' stored preview.
                 Dim myimage As Image = New Bitmap(Image.FromStream(New MemoryStream(File.ReadAllBytes(thumbnailfileName))))
                 VideoInfo.PreviewImage = CType(myimage.Clone, Image)
-
-                myimage = My.Resources.fleche1
 
             End If
 
@@ -130,14 +125,14 @@ Partial Public Class Landalia2
     End Sub
 
     Private Sub FeedbackToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FeedbackToolStripMenuItem.Click
-        StartFeebBack()
+        StartFeedback()
     End Sub
 
     Private Sub AboutToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AboutToolStripMenuItem.Click
         Dim about As New AboutBox
         about.ShowDialog()
     End Sub
-    Private Sub StartFeebBack()
+    Private Sub StartFeedback()
         Dim feedback As New Feedback(False, "")
         feedback.ShowDialog()
         feedback.Dispose()
@@ -368,9 +363,9 @@ Partial Public Class Landalia2
         MakeTaskList(optioninfo, VideoList)
         Dim Ecount As Integer = Nothing
 
-        For Each VideoInfo As VideoInfo In VideoList
+        For Each video As VideoInfo In VideoList
             If Library.SharedValue.UserCancel Then Exit For
-            PrepareVideo(VideoInfo, optioninfo, Ecount)
+            PrepareVideo(video, optioninfo, Ecount)
         Next
 
     End Sub
@@ -432,13 +427,12 @@ Partial Public Class Landalia2
         Dim settings As New Settings
         ' If YouTube is among the selected destinations, the Facebook posts reuse that upload.
         ' Otherwise an extra row is shown for the YouTube upload that the post needs.
-        Dim FinalPass As Boolean = True
         If YoutubeInTheList(videoinfo) Then
 
             For Each s As String In videoinfo.ServerGuidList.Split(",")
                 Dim server As ServerInfo = settings.GetServer(s)
                 If server.ServerType = ServerType.Facebook Then
-                    li.ImageIndex = 0
+                    li.ImageIndex = ImageType.Waiting
                     li.SubItems.Add("Posting video on " & server.ServerName)
                     progresslistview.Items.Add(li)
                     li = New ListViewItem
@@ -446,7 +440,7 @@ Partial Public Class Landalia2
 
             Next
         Else
-            li.ImageIndex = 0
+            li.ImageIndex = ImageType.Waiting
             li.SubItems.Add("Uploading video on Youtube for facebook")
             progresslistview.Items.Add(li)
             li = New ListViewItem
@@ -454,7 +448,7 @@ Partial Public Class Landalia2
                 Dim server As ServerInfo = settings.GetServer(s)
                 If server.ServerType = ServerType.Facebook Then
 
-                    li.ImageIndex = 0
+                    li.ImageIndex = ImageType.Waiting
                     li.SubItems.Add("Posting video on " & server.ServerName)
                     progresslistview.Items.Add(li)
                     li = New ListViewItem
@@ -526,17 +520,17 @@ Partial Public Class Landalia2
                 Next
 
             Else
-                Dim categoryInfo As New ServerInfo
+                Dim destination As New ServerInfo
                 If Not ISSpecialAction() Then
-                    categoryInfo = settings.GetServer(vid.ServerGuidList)
+                    destination = settings.GetServer(vid.ServerGuidList)
                 Else
-                    categoryInfo = settings.GetSpecialActionServer(vid.ServerGuidList)
+                    destination = settings.GetSpecialActionServer(vid.ServerGuidList)
                 End If
-                If categoryInfo.ServerType = ServerType.Facebook Then
+                If destination.ServerType = ServerType.Facebook Then
                     AddFacebookTask(VideoInfo)
                 Else
                     li.ImageIndex = ImageType.Waiting
-                    li.SubItems.Add("Uploading video on " & categoryInfo.ServerName)
+                    li.SubItems.Add("Uploading video on " & destination.ServerName)
                     progresslistview.Items.Add(li)
                     li = New ListViewItem
                 End If
@@ -596,33 +590,33 @@ Partial Public Class Landalia2
                         End If
                     Next
                 Else
-                    Dim categoryInfo As New ServerInfo
+                    Dim destination As New ServerInfo
                     If Not ISSpecialAction() Then
-                        categoryInfo = settings.GetServer(videoinfo.ServerGuidList)
+                        destination = settings.GetServer(videoinfo.ServerGuidList)
                     Else
-                        categoryInfo = settings.GetSpecialActionServer(videoinfo.ServerGuidList)
+                        destination = settings.GetSpecialActionServer(videoinfo.ServerGuidList)
                     End If
-                    If categoryInfo.ServerType = ServerType.Facebook Then
+                    If destination.ServerType = ServerType.Facebook Then
                         If HaveYoutubeAccount(videoinfo) Then
-                            categoryInfo = GetMyYoutubeAccount()
+                            destination = GetMyYoutubeAccount()
                         Else
-                            categoryInfo = UserSettings.GetLandaliaYoutubeAccount
+                            destination = UserSettings.GetLandaliaYoutubeAccount
                         End If
-                        categoryInfo = settings.GetServer(videoinfo.ServerGuidList)
+                        destination = settings.GetServer(videoinfo.ServerGuidList)
                         Dim facebookUpload As New FaceBookUpload
-                        If Not facebookUpload.Upload(categoryInfo, videoinfo) Then
+                        If Not facebookUpload.Upload(destination, videoinfo) Then
                             ' When Upload returns False, this loop pumps window messages until
                             ' something sets SharedValue.VideoStatus to 1. It then puts the flag
                             ' back to 0 so the next wait of this kind starts from a clean state.
                             ' The same wait pattern appears at each Facebook upload.
-                            Do While Library.SharedValue.VideoStatus <> 1
+                            Do While Library.SharedValue.VideoStatus <> FTPStatus.TransfertComplete
                                 Application.DoEvents()
                             Loop
-                            Library.SharedValue.VideoStatus = 0
+                            Library.SharedValue.VideoStatus = FTPStatus.WaitingProgress
                         End If
                         General.UpdateTaskList(progresslistview)
                     Else
-                        SendVideo(videoinfo, categoryInfo, optioninfo)
+                        SendVideo(videoinfo, destination, optioninfo)
                     End If
                 End If
                 If videoinfo.ServerGuidList.Contains(",") Then
@@ -633,10 +627,10 @@ Partial Public Class Landalia2
                             If YoutubeInTheList(videoinfo) Then
                                 Dim facebookUpload As New FaceBookUpload
                                 If Not facebookUpload.Upload(server, videoinfo) Then
-                                    Do While Library.SharedValue.VideoStatus <> 1
+                                    Do While Library.SharedValue.VideoStatus <> FTPStatus.TransfertComplete
                                         Application.DoEvents()
                                     Loop
-                                    Library.SharedValue.VideoStatus = 0
+                                    Library.SharedValue.VideoStatus = FTPStatus.WaitingProgress
                                 End If
                             Else
                                 'We search for the youtube url
@@ -654,10 +648,10 @@ Partial Public Class Landalia2
 
                                 Dim facebookUpload As New FaceBookUpload
                                 If Not facebookUpload.Upload(server, videoinfo) Then
-                                    Do While Library.SharedValue.VideoStatus <> 1
+                                    Do While Library.SharedValue.VideoStatus <> FTPStatus.TransfertComplete
                                         Application.DoEvents()
                                     Loop
-                                    Library.SharedValue.VideoStatus = 0
+                                    Library.SharedValue.VideoStatus = FTPStatus.WaitingProgress
                                 End If
                             End If
                             General.UpdateTaskList(progresslistview)

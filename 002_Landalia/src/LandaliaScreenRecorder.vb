@@ -74,9 +74,9 @@ Public Class LandaliaScreenRecorder
             Dim inputAudio As Integer = 0
             Dim found = False
             Try
-                For Each e1 As SCREEN2VIDEOLib.AudioDevice In AxScreen2Video1.AudioDevices
+                For Each audioDevice As SCREEN2VIDEOLib.AudioDevice In AxScreen2Video1.AudioDevices
                     found = True
-                    If e1.Name = optionsInfo.InputAudioDevide Then
+                    If audioDevice.Name = optionsInfo.InputAudioDevide Then
                         Exit For
                     End If
                     inputAudio = inputAudio + 1
@@ -265,10 +265,10 @@ Public Class LandaliaScreenRecorder
     Private Sub LandaliaScreenRecorder_Shown(sender As Object, e As EventArgs) Handles MyBase.Shown
     End Sub
     Private Sub LandaliaScreenRecorder_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        LoadAPplicationList()
+        LoadApplicationList()
     End Sub
 
-    Private Sub LoadAPplicationList()
+    Private Sub LoadApplicationList()
         ' Only processes with a main window title are listed, one node per title.
         For Each pro As Process In Process.GetProcesses()
             If pro.MainWindowTitle <> vbNullString Then
@@ -278,9 +278,7 @@ Public Class LandaliaScreenRecorder
 
         ' Assumes at least one titled window exists; an empty tree makes this index throw
         ' ArgumentOutOfRangeException.
-        Dim d As TreeNode = TreeView1.Nodes(0)
-
-        TreeView1.SelectedNode = d
+        TreeView1.SelectedNode = TreeView1.Nodes(0)
         Me.Focus()
         TreeView1.Select()
     End Sub

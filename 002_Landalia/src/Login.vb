@@ -27,12 +27,12 @@ Public Class Login
     End Sub
 
 #Region "show login"
-    Private Sub Showlogin(ByVal vig As LandaliaLabel)
-        vig.LabelText = "Welcome " + Library.SharedValue.DisplayName + " you are connected"
+    Private Sub Showlogin(ByVal statusLabel As LandaliaLabel)
+        statusLabel.LabelText = "Welcome " + Library.SharedValue.DisplayName + " you are connected"
         Dim gra As Graphics = Me.CreateGraphics()
-        Dim textSize As SizeF = gra.MeasureString(vig.LabelText, New Font("Tahoma", 10))
-        vig.Width = textSize.Width + 20
-        vig.Location = New Point((660 - textSize.Width) + 100, 0)
+        Dim textSize As SizeF = gra.MeasureString(statusLabel.LabelText, New Font("Tahoma", 10))
+        statusLabel.Width = textSize.Width + 20
+        statusLabel.Location = New Point((660 - textSize.Width) + 100, 0)
     End Sub
 #End Region
 End Class

@@ -24,11 +24,11 @@ Public Class RecordVideo
     End Enum
     Dim CurrentState As PlayState = PlayState.Stopped
     ''' <summary>
-    ''' Convert.ToInt32 accepts the 0X prefix with base 16, so D is 32768 (WM_APP) and
+    ''' Convert.ToInt32 accepts the 0X prefix with base 16, so WM_APP is 32768 and
     ''' WM_GRAPHNOTIFY below is 32769.
     ''' </summary>
-    Dim D As Integer = Convert.ToInt32("0X8000", 16)
-    Public WM_GRAPHNOTIFY As Integer = (D + 1)
+    Dim WM_APP As Integer = Convert.ToInt32("0X8000", 16)
+    Public WM_GRAPHNOTIFY As Integer = (WM_APP + 1)
     Dim recordOn As Boolean = False
 #Region "directshow_vars"
     Dim VideoWindow As IVideoWindow = Nothing
@@ -97,7 +97,7 @@ Public Class RecordVideo
     End Sub
 
 
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub RecordVideo_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim setting As New Library.Software.Settings
         Dim info As OptionsInfo = setting.GetOptions()
         ' The file name is picked here, from the files already in the folder, and again at each
@@ -227,13 +227,13 @@ Public Class RecordVideo
     ''' Returns the chosen video device (videoDeviceName) as a filter.
     ''' </summary>
     Public Function FindVideoCaptureDevice() As DirectShowLib.IBaseFilter
-        Return M1_FindCaptureDevice(videoDeviceName)
+        Return FindCaptureDevice(videoDeviceName)
     End Function
 
     ''' <summary>
     ''' Returns the video input device with this name as a filter, or Nothing when there is none.
     ''' </summary>
-    Public Function M1_FindCaptureDevice(ByVal deviceName As String) As DirectShowLib.IBaseFilter
+    Public Function FindCaptureDevice(ByVal deviceName As String) As DirectShowLib.IBaseFilter
         Dim filter As Object = Nothing
         For Each device As DsDevice In DsDevice.GetDevicesOfCat(FilterCategory.VideoInputDevice)
             If device.Name = deviceName Then
@@ -316,28 +316,28 @@ Public Class RecordVideo
         ' its width and height are replaced, with vWidth and vHeight.
         hr = ismc.GetStreamCaps(da, mt, ptrStruct)
 
-        Dim rgb As Object = New VideoInfoHeader()
-        Marshal.PtrToStructure(mt.formatPtr, rgb)
-        Dim ty As Type = rgb.GetType
-        Dim fzz As Reflection.FieldInfo = ty.GetField("BmiHeader")
-        Dim rar As Object = fzz.GetValue(rgb)
-        Dim qq As BitmapInfoHeader = rar
+        Dim videoHeader As Object = New VideoInfoHeader()
+        Marshal.PtrToStructure(mt.formatPtr, videoHeader)
+        Dim headerType As Type = videoHeader.GetType
+        Dim bmiField As Reflection.FieldInfo = headerType.GetField("BmiHeader")
+        Dim bmiValue As Object = bmiField.GetValue(videoHeader)
+        Dim bmiHeader As BitmapInfoHeader = bmiValue
 
-        qq.Width = vWidth
-        qq.Height = vHeight
-        fzz.SetValue(rgb, rar)
+        bmiHeader.Width = vWidth
+        bmiHeader.Height = vHeight
+        bmiField.SetValue(videoHeader, bmiValue)
         ' The edited header is copied back over the media type's format block, so SetFormat
         ' receives the new size with the rest of capability 0 unchanged.
-        Marshal.StructureToPtr(rgb, mt.formatPtr, False)
+        Marshal.StructureToPtr(videoHeader, mt.formatPtr, False)
         hr = ismc.SetFormat(mt)
         ptrStruct = Nothing
         pArry = Nothing
         mt = Nothing
-        rgb = Nothing
-        ty = Nothing
-        fzz = Nothing
-        rar = Nothing
-        qq = Nothing
+        videoHeader = Nothing
+        headerType = Nothing
+        bmiField = Nothing
+        bmiValue = Nothing
+        bmiHeader = Nothing
         If Marshal.IsComObject(ismc) Then Marshal.ReleaseComObject(ismc)
         ismc = Nothing
     End Sub
@@ -460,7 +460,7 @@ Public Class RecordVideo
     End Sub
    
 
-    Private Sub Form1_Resize1(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
+    Private Sub RecordVideo_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
         If (Me.WindowState = FormWindowState.Minimized) And Not recordOn Then
             ' Minimizing stops the preview graph and restoring runs it again; a recording goes on,
             ' as its file would be written afresh.
@@ -500,12 +500,12 @@ Public Class RecordVideo
         If Not (VideoWindow Is Nothing) Then
 
 
-            Dim hoi As String = (vWidth / vHeight)
-            hoi.Replace(",", ".")
+            Dim aspectRatio As String = (vWidth / vHeight)
+            aspectRatio.Replace(",", ".")
             ' A ratio above 1.49 picks a 600x338 frame, otherwise 500x375. For example, 1280/720 =
             ' 1.78 gives 600x338, and 640/480 = 1.33 gives 500x375. The frame is centred, so in
             ' the designer's 624x462 client area the wide frame sits at (12, 62).
-            If (hoi > 1.49) Then
+            If (aspectRatio > 1.49) Then
                 VideoWindow.SetWindowPosition(CInt((ClientSize.Width - 600) / 2), CInt((ClientSize.Height - 338) / 2), 600, 338)
             Else
                 VideoWindow.SetWindowPosition(CInt((ClientSize.Width - 500) / 2), CInt((ClientSize.Height - 375) / 2), 500, 375)
@@ -585,7 +585,7 @@ Public Class RecordVideo
                 'create new collection to store the resolutions
                 resolutionCollection = New Collection
                 'get the resolutions that the current Video device can do and add them to the resolutionCollection 
-                resolutionCollection = GetVideoDeviceResolutions(M1_FindCaptureDevice(ToolStripComboBox1.Items(i)))
+                resolutionCollection = GetVideoDeviceResolutions(FindCaptureDevice(ToolStripComboBox1.Items(i)))
                 ' One resolution list per device, in combo order, so list n belongs to combo index
                 ' n - 1.
                 deviceResolutionsCollection.Add(resolutionCollection)
@@ -668,25 +668,25 @@ Public Class RecordVideo
 
                 hr = StreamConfig.GetStreamCaps(index, mt, ptrStruct)
 
-                Dim rgb As Object = New DirectShowLib.VideoInfoHeader()
-                Marshal.PtrToStructure(mt.formatPtr, rgb)
-                Dim ty As Type = rgb.GetType
-                Dim fzz As Reflection.FieldInfo = ty.GetField("BmiHeader")
-                Dim rar As Object = fzz.GetValue(rgb)
-                Dim qq As DirectShowLib.BitmapInfoHeader = rar
+                Dim videoHeader As Object = New DirectShowLib.VideoInfoHeader()
+                Marshal.PtrToStructure(mt.formatPtr, videoHeader)
+                Dim headerType As Type = videoHeader.GetType
+                Dim bmiField As Reflection.FieldInfo = headerType.GetField("BmiHeader")
+                Dim bmiValue As Object = bmiField.GetValue(videoHeader)
+                Dim bmiHeader As DirectShowLib.BitmapInfoHeader = bmiValue
                 Dim resolution(1) As String
-                resolution(0) = qq.Width
-                resolution(1) = qq.Height
+                resolution(0) = bmiHeader.Width
+                resolution(1) = bmiHeader.Height
 
                 stringsCollectionVideoResolutions.Add(resolution)
                 ptrStruct = Nothing
                 pArry = Nothing
                 mt = Nothing
-                rgb = Nothing
-                ty = Nothing
-                fzz = Nothing
-                rar = Nothing
-                qq = Nothing
+                videoHeader = Nothing
+                headerType = Nothing
+                bmiField = Nothing
+                bmiValue = Nothing
+                bmiHeader = Nothing
 
             Next
             Marshal.ReleaseComObject(StreamConfig)
