@@ -16,22 +16,22 @@ Class AddVideo
     Public audiobit As String = ""
 
 
-    Sub New(ByVal path__1 As String)
+    Sub New(ByVal filePath As String)
         Try
 
             ' Given only an input file, ffmpeg prints the stream details to standard error.
             ' GetOutput returns "" if the process can't be started.
-            Dim outputa As String = GetOutput("ffmpeg.exe", path__1)
+            Dim output As String = GetOutput("ffmpeg.exe", filePath)
 
             ' This throw lands in the outer Catch, so every field, including name, keeps its ""
             ' default.
-            If outputa = "" Then
+            If output = "" Then
                 Throw New Exception("Cannot find ffmpeg")
             End If
 
 
             Dim splitword As String
-            If outputa.Contains("Invalid data found when processing input") OrElse outputa.Contains("could not find codec parameters") Then
+            If output.Contains("Invalid data found when processing input") OrElse output.Contains("could not find codec parameters") Then
 
                 splitword = "not found"
                 Try
@@ -43,11 +43,11 @@ Class AddVideo
 
             End If
 
-            name = System.IO.Path.GetFileName(path__1)
+            name = System.IO.Path.GetFileName(filePath)
 
 
             Try
-                Dim tempsr = outputa
+                Dim tempsr = output
                 ' Searching from "Video:" takes the frame size from the video stream line rather
                 ' than from the first digits-x-digits text anywhere in the output.
                 If tempsr.Contains("Video:") Then
@@ -63,7 +63,7 @@ Class AddVideo
 
             Try
 
-                duration = Regex.Match(outputa, "(?:Duration\:)(.*?)(?:,)", RegexOptions.Singleline).Groups(1).Value.Trim
+                duration = Regex.Match(output, "(?:Duration\:)(.*?)(?:,)", RegexOptions.Singleline).Groups(1).Value.Trim
                 ' Keeps "hh:mm:ss", e.g. "00:01:23.45" becomes "00:01:23". A value shorter than 8
                 ' characters throws here.
                 duration = duration.Remove(8)
@@ -74,27 +74,27 @@ Class AddVideo
             Try
                 ' For "Video: h264 (High), yuv420p," the text up to the second comma is split at
                 ' the first comma, giving "H264 (HIGH)".
-                format = Regex.Match(outputa, "(?:Video\:)(.*?,.*?)(?:,)", RegexOptions.Singleline).Groups(1).Value.Trim.Split(",")(0).ToUpper
+                format = Regex.Match(output, "(?:Video\:)(.*?,.*?)(?:,)", RegexOptions.Singleline).Groups(1).Value.Trim.Split(",")(0).ToUpper
             Catch ex As Exception
                 format = "Not available"
             End Try
 
             Try
                 ' A missing match gives "" rather than an exception. Example: "25 tbr" gives "25".
-                fps = Regex.Match(outputa, "([0-9  \.]+)(tbr)", RegexOptions.Singleline).Groups(1).Value.Trim
+                fps = Regex.Match(output, "([0-9  \.]+)(tbr)", RegexOptions.Singleline).Groups(1).Value.Trim
             Catch ex As Exception
                 fps = "Not available"
             End Try
 
             Try
-                bitrate = Regex.Match(outputa, "(?:bitrate\:)(.*?)(?:kb/s)", RegexOptions.Singleline).Groups(1).Value.Trim
+                bitrate = Regex.Match(output, "(?:bitrate\:)(.*?)(?:kb/s)", RegexOptions.Singleline).Groups(1).Value.Trim
             Catch ex As Exception
                 bitrate = "Not available"
             End Try
 
             Try
 
-                Dim tempsr = outputa
+                Dim tempsr = output
                 If tempsr.Contains("Audio:") Then
                     tempsr = tempsr.Substring(tempsr.IndexOf("Audio:"))
                 End If
@@ -106,7 +106,7 @@ Class AddVideo
             End Try
 
             Try
-                Dim tempsr = outputa
+                Dim tempsr = output
                 If tempsr.Contains("Audio:") Then
                     tempsr = tempsr.Substring(tempsr.IndexOf("Audio:"))
                 End If
@@ -139,8 +139,7 @@ Class AddVideo
             si.CreateNoWindow = True
             si.WindowStyle = ProcessWindowStyle.Hidden
             Using ffmpeg As Process = System.Diagnostics.Process.Start(si)
-                Dim ffmpeg_out As System.IO.StreamReader = ffmpeg.StandardError
-                Return ffmpeg_out.ReadToEnd
+                Return ffmpeg.StandardError.ReadToEnd
             End Using
         Catch ex As Exception
             Return ""

@@ -10,7 +10,6 @@ Imports System.Drawing
 Public Class FFMPEG
     Private FrameHeight As Integer
     Private FrameWidth As Integer
-    Private [error] As Boolean = False
     Private ReadOnly FFmpegPreset As String = "libx264-superfast"
     Private ReadOnly FFmpegPresetFirstPass As String = "libx264-superfast_firstpass"
     Dim GetThumbNailVideoInfo As VideoInfo
@@ -46,8 +45,8 @@ Public Class FFMPEG
             GetThumbNailVideoInfo = videoinfo
             GetThumbNailFrameSize = GetFrameSize(videoinfo.FrameSize)
             Dim startThread As New ThreadStart(AddressOf Me.GetThumbNail)
-            Dim getThumbnail As New System.Threading.Thread(startThread)
-            getThumbnail.Start()
+            Dim thumbnailThread As New System.Threading.Thread(startThread)
+            thumbnailThread.Start()
 
             updatelabel.Text = "Making thumbnail..."
             updatelabel.Refresh()
@@ -56,10 +55,9 @@ Public Class FFMPEG
             ' This is a timed display, not measured progress. The bar rises about 7 per second
             ' over 14 seconds, then holds at 100 until the thumbnail thread ends. DoEvents keeps
             ' the form responsive meanwhile.
-            Dim testNow As Date = Now
-            Dim testTime As Date = testNow.AddSeconds(14)
+            Dim testTime As Date = Now.AddSeconds(14)
             progress.Value = 0
-            While getThumbnail.IsAlive
+            While thumbnailThread.IsAlive
                 If testTime >= Now.AddSeconds(13) Then
                     progress.Value = 7
                 End If
@@ -154,7 +152,7 @@ Public Class FFMPEG
         ' Resolved once, so pass 1 and pass 2 both write this same path, and pass 2 overwrites it
         ' through -y.
         Dim output As String = GetDestination(videoinfo)
-        Dim pLoop As Single = 0.0
+        Dim inputDuration As Single = 0.0
         Dim startInfoPass1 As New ProcessStartInfo
         startInfoPass1.FileName = mySettings.GetAPPPath & "ffmpeg.exe"
         ' Pass-log files are written relative to this folder. Pass 2 reuses the same StartInfo, so
@@ -178,7 +176,7 @@ Public Class FFMPEG
         processHandlePass1.StartInfo = startInfoPass1
         processHandlePass1.Start()
 
-        pLoop = 0
+        inputDuration = 0
         While True
 
             ' A cancel leaves the read loop and marks UploadSuccess False.
@@ -194,17 +192,17 @@ Public Class FFMPEG
             Try
                 If s Is Nothing Then Exit While
 
-                If pLoop = 0 Then
+                If inputDuration = 0 Then
 
-                    ' pLoop stays 0 until FFmpeg prints the input duration. "Duration:
+                    ' inputDuration stays 0 until FFmpeg prints the input duration. "Duration:
                     ' 00:01:30.50," gives 0*3600 + 1*60 + 30.5 = 90.5 seconds. Until then, "time="
                     ' lines are ignored.
                     Dim d As New Regex("Duration: ([0-9]{2}):([0-9]{2}):([0-9.]+),")
                     Dim r As Match = d.Match(s)
                     If r.Success Then
-                        pLoop = Single.Parse(r.Groups(1).Value) * 3600
-                        pLoop += Single.Parse(r.Groups(2).Value) * 60
-                        pLoop += Single.Parse(r.Groups(3).Value, Globalization.CultureInfo.InvariantCulture)
+                        inputDuration = Single.Parse(r.Groups(1).Value) * 3600
+                        inputDuration += Single.Parse(r.Groups(2).Value) * 60
+                        inputDuration += Single.Parse(r.Groups(3).Value, Globalization.CultureInfo.InvariantCulture)
                     End If
                 Else
 
@@ -219,7 +217,7 @@ Public Class FFMPEG
 
                         ' Gives a fraction of the input duration. time=45.25 against 90.5 gives
                         ' 0.5, which is 50 on a 0–100 bar.
-                        Dim percent As Single = time / pLoop
+                        Dim percent As Single = time / inputDuration
                         UpdateProgressbar(percent, progressbar)
                     End If
                 End If
@@ -254,7 +252,7 @@ Public Class FFMPEG
         processHandlePass1.StartInfo = startInfoPass1
         processHandlePass1.Start()
 
-        pLoop = 0
+        inputDuration = 0
 
         While True
             If SharedValue.UserCancel = True Then
@@ -268,13 +266,13 @@ Public Class FFMPEG
             Try
                 If ss Is Nothing Then Exit While
 
-                If pLoop = 0 Then
+                If inputDuration = 0 Then
                     Dim dd As New Regex("Duration: ([0-9]{2}):([0-9]{2}):([0-9.]+),")
                     Dim rr As Match = dd.Match(ss)
                     If rr.Success Then
-                        pLoop = Single.Parse(rr.Groups(1).Value) * 3600
-                        pLoop += Single.Parse(rr.Groups(2).Value) * 60
-                        pLoop += Single.Parse(rr.Groups(3).Value, Globalization.CultureInfo.InvariantCulture)
+                        inputDuration = Single.Parse(rr.Groups(1).Value) * 3600
+                        inputDuration += Single.Parse(rr.Groups(2).Value) * 60
+                        inputDuration += Single.Parse(rr.Groups(3).Value, Globalization.CultureInfo.InvariantCulture)
                     End If
                 Else
                     Dim tt As New Regex("time=([0-9.]+) ")
@@ -287,7 +285,7 @@ Public Class FFMPEG
                             time = Single.Parse(mm.Groups(1).Value, Globalization.CultureInfo.InvariantCulture)
                         End If
 
-                        Dim percent As Single = time / pLoop
+                        Dim percent As Single = time / inputDuration
                         UpdateProgressbar(percent, progressbar)
                     End If
                 End If
@@ -329,11 +327,9 @@ Public Class FFMPEG
     Private Sub OnePassVideoEncoding(ByVal videoinfo As VideoInfo, ByVal YouTube As Boolean, ByVal progressbar As ProgressBar)
         Dim audioType As String
         audioType = "libfaac"
-        If YouTube = True Then
-        End If
         Dim mySettings As New Settings
         Dim framesize As String = GetFrameSize(videoinfo.FrameSize)
-        Dim execSWF As String = mySettings.GetAPPPath
+        Dim appPath As String = mySettings.GetAPPPath
         Dim startsecond As Integer = videoinfo.VideoStart
         Dim duration As Integer = videoinfo.Duration
 
@@ -342,8 +338,8 @@ Public Class FFMPEG
         Dim output As String = GetDestination(videoinfo)
 
         Dim startInfoPass1 As New ProcessStartInfo
-        startInfoPass1.FileName = execSWF & "ffmpeg.exe"
-        startInfoPass1.Arguments = "-i " & Chr(34) & videoinfo.InputVideoPath & videoinfo.InputVideoName & Chr(34) & " -acodec " & audioType & " -vcodec libx264 -fpre " & Chr(34) & execSWF & FFmpegPreset & Chr(34) & " -me_method epzs -ss " & startsecond.ToString & " -t " & duration.ToString & " -s " & framesize & " -ar 44100 -ab 120K -r " & fr & " -b " & videobit & "K " & watermark_parameters(videoinfo) & " -y -threads 0 " & Chr(34) & output & Chr(34)
+        startInfoPass1.FileName = appPath & "ffmpeg.exe"
+        startInfoPass1.Arguments = "-i " & Chr(34) & videoinfo.InputVideoPath & videoinfo.InputVideoName & Chr(34) & " -acodec " & audioType & " -vcodec libx264 -fpre " & Chr(34) & appPath & FFmpegPreset & Chr(34) & " -me_method epzs -ss " & startsecond.ToString & " -t " & duration.ToString & " -s " & framesize & " -ar 44100 -ab 120K -r " & fr & " -b " & videobit & "K " & watermark_parameters(videoinfo) & " -y -threads 0 " & Chr(34) & output & Chr(34)
         startInfoPass1.UseShellExecute = False
         startInfoPass1.CreateNoWindow = True
         startInfoPass1.WindowStyle = ProcessWindowStyle.Hidden
@@ -354,7 +350,7 @@ Public Class FFMPEG
         encoder.StartInfo = startInfoPass1
         encoder.Start()
 
-        Dim pLoop As Single = 0
+        Dim inputDuration As Single = 0
         While True
             If SharedValue.UserCancel = True Then
                 videoinfo.UploadSuccess = False
@@ -371,7 +367,7 @@ Public Class FFMPEG
             Try
 
                 If s Is Nothing Then Exit While
-                If pLoop = 0 Then
+                If inputDuration = 0 Then
 
                     Dim d As New Regex("Duration: ([0-9]{2}):([0-9]{2}):([0-9.]+),")
                     Dim r As Match = d.Match(s)
@@ -379,9 +375,9 @@ Public Class FFMPEG
 
                     If r.Success Then
                         Try
-                            pLoop = Single.Parse(r.Groups(1).Value) * 3600
-                            pLoop += Single.Parse(r.Groups(2).Value) * 60
-                            pLoop += Single.Parse(r.Groups(3).Value, Globalization.CultureInfo.InvariantCulture)
+                            inputDuration = Single.Parse(r.Groups(1).Value) * 3600
+                            inputDuration += Single.Parse(r.Groups(2).Value) * 60
+                            inputDuration += Single.Parse(r.Groups(3).Value, Globalization.CultureInfo.InvariantCulture)
                         Catch ex As Exception
 
                         End Try
@@ -403,7 +399,7 @@ Public Class FFMPEG
                                 time = Single.Parse(m.Groups(1).Value, Globalization.CultureInfo.InvariantCulture)
                             End If
 
-                            Dim percent As Single = time / pLoop
+                            Dim percent As Single = time / inputDuration
                             UpdateProgressbar(percent, progressbar)
                         Catch ex As FormatException
                         Catch ex As OverflowException
@@ -552,10 +548,9 @@ Public Class FFMPEG
             AtomicProcess.Start()
             AtomicProcess.WaitForExit()
             AtomicProcess.Close()
-            Dim testNow As Date = Now
             ' The tool has already exited by this point. These 8 seconds only step the bar from 30
             ' to 90 while still honoring cancel. A cancel here returns False.
-            Dim testTime As Date = testNow.AddSeconds(8)
+            Dim testTime As Date = Now.AddSeconds(8)
             While testTime > Now
                 If SharedValue.UserCancel = True Then
                     videoinfo.UploadSuccess = False
@@ -613,7 +608,7 @@ Public Class FFMPEG
             Dim mySettings As New Settings
             Dim thumbpath As String = mySettings.GetAPPPath
             ' Seeks to the whole seconds of half the duration: 91 gives 45.5, which gives "45".
-            Dim newsize As Integer = (GetThumbNailVideoInfo.Duration / 2).ToString.Replace(",", ",").Split(Chr(46))(0)
+            Dim seekSecond As Integer = (GetThumbNailVideoInfo.Duration / 2).ToString.Split(Chr(46))(0)
             Dim videofile As String = GetThumbNailVideoInfo.OutputVideoPath & GetThumbNailVideoInfo.OutputVideoName
             Dim thumbnail As String = mySettings.GetConfigPath & "thumb.jpg"
 
@@ -621,11 +616,11 @@ Public Class FFMPEG
             framesizesplit = videoheight / 100
             ' Builds a 100-pixel-high thumbnail with a proportional even width. 640x360 gives
             ' split 3.6, then 177.78, then "176x100".
-            Dim newFramSize As String = GetWidth(videowidth / framesizesplit) & "x100"
+            Dim newFrameSize As String = GetWidth(videowidth / framesizesplit) & "x100"
 
             Dim startInfoPass1 As New ProcessStartInfo
             startInfoPass1.FileName = thumbpath & "ffmpeg.exe"
-            startInfoPass1.Arguments = "-y -i " & Chr(34) & videofile & Chr(34) & " -ss " & newsize & " -vframes 1 -s " & newFramSize & " -an " & Chr(34) & thumbnail & Chr(34)
+            startInfoPass1.Arguments = "-y -i " & Chr(34) & videofile & Chr(34) & " -ss " & seekSecond & " -vframes 1 -s " & newFrameSize & " -an " & Chr(34) & thumbnail & Chr(34)
             startInfoPass1.UseShellExecute = False
             startInfoPass1.CreateNoWindow = True
             startInfoPass1.WindowStyle = ProcessWindowStyle.Hidden
@@ -637,9 +632,9 @@ Public Class FFMPEG
 
             framesizesplit = videoheight / 480
             thumbnail = mySettings.GetConfigPath & "bigthumb.jpg"
-            newFramSize = GetWidth(videowidth / framesizesplit) & "x480"
+            newFrameSize = GetWidth(videowidth / framesizesplit) & "x480"
             startInfoPass1.FileName = thumbpath & "ffmpeg.exe"
-            startInfoPass1.Arguments = "-y -i " & Chr(34) & videofile & Chr(34) & " -ss " & newsize & " -vframes 1 -s " & newFramSize & " -an " & Chr(34) & thumbnail & Chr(34)
+            startInfoPass1.Arguments = "-y -i " & Chr(34) & videofile & Chr(34) & " -ss " & seekSecond & " -vframes 1 -s " & newFrameSize & " -an " & Chr(34) & thumbnail & Chr(34)
             startInfoPass1.UseShellExecute = False
             startInfoPass1.CreateNoWindow = True
             startInfoPass1.WindowStyle = ProcessWindowStyle.Hidden

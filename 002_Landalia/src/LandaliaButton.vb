@@ -12,7 +12,7 @@ Class LandaliaButton
     Private _image As Image = My.Resources.PreferencesLandalia
 
     Protected Overrides Sub OnDraw()
-        Dim SizeF As Single = Me.Font.Size
+        Dim fontSize As Single = Me.Font.Size
         If _zoom = False Then
 
             ' Without Zoom the image is drawn 4 pixels smaller each way from y = 5. With Zoom it
@@ -26,8 +26,8 @@ Class LandaliaButton
             graphics.DrawImage(_image, bounds)
 
             Dim g As Graphics = Me.CreateGraphics()
-            Dim mySizeF As Font = New Font("Tahoma", SizeF)
-            Dim stringSize As SizeF = g.MeasureString(_text, mySizeF)
+            Dim myFont As Font = New Font("Tahoma", fontSize)
+            Dim stringSize As SizeF = g.MeasureString(_text, myFont)
 
 
             ' The caption is centered using its measured width at the control's font size.
@@ -35,9 +35,9 @@ Class LandaliaButton
             Dim mybrush As System.Drawing.Brush = New SolidBrush(Color.Black)
 
 
-            Me.DrawText(_text, "Tahoma", SizeF, FontStyle.Regular, mybrush, position)
+            Me.DrawText(_text, "Tahoma", fontSize, FontStyle.Regular, mybrush, position)
             g.Dispose()
-            mySizeF.Dispose()
+            myFont.Dispose()
             mybrush.Dispose()
         Else
 
@@ -48,15 +48,15 @@ Class LandaliaButton
             graphics.DrawImage(_image, bounds)
 
             Dim g As Graphics = Me.CreateGraphics()
-            Dim mySizeF As Font = New Font("Tahoma", SizeF)
-            Dim stringSize As SizeF = g.MeasureString(_text, mySizeF)
+            Dim myFont As Font = New Font("Tahoma", fontSize)
+            Dim stringSize As SizeF = g.MeasureString(_text, myFont)
 
             Dim position As Point = New Point((Me.Width / 2 - stringSize.Width / 2), Me.Height - 18)
             Dim mybrush As System.Drawing.Brush = New SolidBrush(Color.Black)
 
-            Me.DrawText(_text, "Tahoma", SizeF, FontStyle.Regular, mybrush, position)
+            Me.DrawText(_text, "Tahoma", fontSize, FontStyle.Regular, mybrush, position)
             g.Dispose()
-            mySizeF.Dispose()
+            myFont.Dispose()
             mybrush.Dispose()
         End If
     End Sub

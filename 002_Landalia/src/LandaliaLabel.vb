@@ -4,76 +4,76 @@
 Public Class LandaliaLabel
     Inherits DrawingArea
     Private _align As String = ""
-    Private _bold As Boolean
+    Private _normal As Boolean
     Private _color As Brush = Brushes.Black
 
 
     Protected Overrides Sub OnDraw()
-        Dim SizeF As Single = Me.Font.Size
+        Dim fontSize As Single = Me.Font.Size
         ' Only the exact string "Left" draws at (5, 2). Any other value, including the "" default,
         ' centers the text 18 pixels above the bottom edge.
         If LabelAlign = "Left" Then
 
             ' Normal = True draws regular weight; False draws bold.
-            If _bold = True Then
+            If _normal = True Then
                 Dim g As Graphics = Me.CreateGraphics()
-                Dim mySizeF As Font = New Font("Tahoma", SizeF)
-                Dim stringSize As SizeF = g.MeasureString(_mytext, mySizeF)
+                Dim myFont As Font = New Font("Tahoma", fontSize)
+                Dim stringSize As SizeF = g.MeasureString(_mytext, myFont)
 
                 Dim position As Point = New Point(5, 2)
                 Dim mybrush As System.Drawing.Brush = New SolidBrush(System.Drawing.SystemColors.ControlDarkDark)
 
-                DrawText(_mytext, "Tahoma", SizeF, FontStyle.Regular, mybrush, position)
+                DrawText(_mytext, "Tahoma", fontSize, FontStyle.Regular, mybrush, position)
                 g.Dispose()
-                mySizeF.Dispose()
+                myFont.Dispose()
                 mybrush.Dispose()
             Else
 
                 Dim g As Graphics = Me.CreateGraphics()
-                Dim mySizeF As Font = New Font("Tahoma", SizeF + 1)
-                Dim stringSize As SizeF = g.MeasureString(_mytext, mySizeF)
+                Dim myFont As Font = New Font("Tahoma", fontSize + 1)
+                Dim stringSize As SizeF = g.MeasureString(_mytext, myFont)
 
 
                 Dim position As Point = New Point(5, 2)
                 Dim mybrush As System.Drawing.Brush = New SolidBrush(System.Drawing.SystemColors.ControlDarkDark)
 
-                DrawText(_mytext, "Tahoma", SizeF, FontStyle.Bold, mybrush, position)
+                DrawText(_mytext, "Tahoma", fontSize, FontStyle.Bold, mybrush, position)
                 g.Dispose()
-                mySizeF.Dispose()
+                myFont.Dispose()
                 mybrush.Dispose()
             End If
 
         Else
 
-            If _bold = True Then
+            If _normal = True Then
                 Dim g As Graphics = Me.CreateGraphics()
-                Dim mySizeF As Font = New Font("Tahoma", SizeF)
-                Dim stringSize As SizeF = g.MeasureString(_mytext, mySizeF)
+                Dim myFont As Font = New Font("Tahoma", fontSize)
+                Dim stringSize As SizeF = g.MeasureString(_mytext, myFont)
 
 
                 ' For example, a 100-wide control and 40-wide text give x = 30.
                 Dim position As Point = New Point(Me.Width / 2 - stringSize.Width / 2, Me.Height - 18)
                 Dim mybrush As System.Drawing.Brush = New SolidBrush(System.Drawing.SystemColors.ControlDarkDark)
 
-                DrawText(_mytext, "Tahoma", SizeF, FontStyle.Regular, mybrush, position)
+                DrawText(_mytext, "Tahoma", fontSize, FontStyle.Regular, mybrush, position)
                 g.Dispose()
-                mySizeF.Dispose()
+                myFont.Dispose()
                 mybrush.Dispose()
 
             Else
                 Dim g As Graphics = Me.CreateGraphics()
-                Dim mySizeF As Font = New Font("Tahoma", SizeF + 1)
+                Dim myFont As Font = New Font("Tahoma", fontSize + 1)
                 ' Centering here uses the width of a regular Tahoma one point larger than the bold
                 ' text being drawn.
-                Dim stringSize As SizeF = g.MeasureString(_mytext, mySizeF)
+                Dim stringSize As SizeF = g.MeasureString(_mytext, myFont)
 
 
                 Dim position As Point = New Point(Me.Width / 2 - stringSize.Width / 2, Me.Height - 18)
                 Dim mybrush As System.Drawing.Brush = New SolidBrush(System.Drawing.SystemColors.ControlDarkDark)
 
-                DrawText(_mytext, "Tahoma", SizeF, FontStyle.Bold, mybrush, position)
+                DrawText(_mytext, "Tahoma", fontSize, FontStyle.Bold, mybrush, position)
                 g.Dispose()
-                mySizeF.Dispose()
+                myFont.Dispose()
                 mybrush.Dispose()
             End If
 
@@ -85,10 +85,10 @@ Public Class LandaliaLabel
     ''' </summary>
     Public Property Normal As Boolean
         Get
-            Return _bold
+            Return _normal
         End Get
         Set(ByVal value As Boolean)
-            _bold = value
+            _normal = value
         End Set
     End Property
 

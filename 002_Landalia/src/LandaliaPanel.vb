@@ -6,18 +6,18 @@ Class LandaliaPanel
 
     Protected Overrides Sub OnDraw()
 
-        Dim SizeF As Single = Me.Font.Size
+        Dim fontSize As Single = Me.Font.Size
         Dim g As Graphics = Me.CreateGraphics()
-        Dim mySizeF As Font = New Font("Tahoma", SizeF)
-        Dim stringSize As SizeF = g.MeasureString("", mySizeF)
+        Dim myFont As Font = New Font("Tahoma", fontSize)
+        Dim stringSize As SizeF = g.MeasureString("", myFont)
 
 
         Dim position As Point = New Point(2, 2)
         Dim mybrush As System.Drawing.Brush = New SolidBrush(System.Drawing.SystemColors.ControlDarkDark)
 
-        DrawText("", "Tahoma", SizeF, FontStyle.Regular, mybrush, position)
+        DrawText("", "Tahoma", fontSize, FontStyle.Regular, mybrush, position)
         g.Dispose()
-        mySizeF.Dispose()
+        myFont.Dispose()
         mybrush.Dispose()
     End Sub
 End Class

@@ -254,7 +254,7 @@ Public Class Preview
 
     End Sub
 
-    Private Sub PictureBox1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lkplay.Click
+    Private Sub lkplay_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lkplay.Click
         If AxWindowsMediaPlayer1.playState = WMPLib.WMPPlayState.wmppsPlaying Then
             AxWindowsMediaPlayer1.Ctlcontrols.pause()
         Else
@@ -262,7 +262,7 @@ Public Class Preview
         End If
     End Sub
 
-    Private Sub PictureBox1_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lkstop.Click
+    Private Sub lkstop_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lkstop.Click
         ' Stop rewinds to the range start rather than to zero.
         AxWindowsMediaPlayer1.Ctlcontrols.currentPosition = rangeBar1.RangeMinimum
         TrackBar1.Value = rangeBar1.RangeMinimum
