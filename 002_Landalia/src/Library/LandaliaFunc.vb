@@ -100,8 +100,8 @@ Public Class LandaliaFunction
                 videoinfo.Status = 666
             End If
 
-            Dim html As String = BridgeSSLURL & String.Format("?apikey={0}&userid={1}&method={2}&vtiid={3}&VideoTitle={4}&VideoDescription={5}&status={6}", APIKEYBridge, info.UserID, "notification", info.VideoGuidID, info.Title, info.Description, videoinfo.Status)
-            Dim strxml As String = myHttp.QuickGetStr(html)
+            Dim url As String = BridgeSSLURL & String.Format("?apikey={0}&userid={1}&method={2}&vtiid={3}&VideoTitle={4}&VideoDescription={5}&status={6}", APIKEYBridge, info.UserID, "notification", info.VideoGuidID, info.Title, info.Description, videoinfo.Status)
+            Dim strxml As String = myHttp.QuickGetStr(url)
             Dim result As InfoList.ResultInfo = ReadResutl(strxml)
             If result.Result Then
 
@@ -125,11 +125,11 @@ Public Class LandaliaFunction
         Return sent
     End Function
     Public Sub SendLogToLandalia()
-        Dim vlist As New Software.Settings
-        For Each log As InfoList.VideoLogInfo In vlist.GetVideoLogList
+        Dim settings As New Software.Settings
+        For Each log As InfoList.VideoLogInfo In settings.GetVideoLogList
             Dim addedvideo As Boolean = AddVideoURL(log)
             If addedvideo Then
-                vlist.DeleteVideoLogInfo(log)
+                settings.DeleteVideoLogInfo(log)
             End If
         Next
     End Sub
@@ -167,13 +167,13 @@ Public Class LandaliaFunction
             loginfo.VideoDescription = myHttp.UrlEncode(loginfo.VideoDescription)
             loginfo.VideoTitle = myHttp.UrlEncode(loginfo.VideoTitle)
             loginfo.VideoKeywords = myHttp.UrlEncode(loginfo.VideoKeywords)
-            Dim html As String = LandaliaFunction.BridgeSSLURL & "?userid=" & loginfo.UserID & "&method=addvideo" & _
+            Dim url As String = LandaliaFunction.BridgeSSLURL & "?userid=" & loginfo.UserID & "&method=addvideo" & _
             "&VTIID=" & loginfo.VideoGuidID & "&ServerName=" & myHttp.UrlEncode(loginfo.ServerName) & "&apikey=" & _
             LandaliaFunction.APIKEYBridge & "&ServerGuid=" & loginfo.ServerGuid & _
             "&VideoDescription=" & loginfo.VideoDescription & "&VideoKeywords=" & loginfo.VideoKeywords & _
             "&VideoTitle=" & loginfo.VideoTitle & "&DateSent=" & loginfo.DateSent & "&VideoURL=" & myHttp.UrlEncode(loginfo.VideoURL) & "&type=" & loginfo.Type & _
             "&status=" & loginfo.Status & "&message=" & myHttp.UrlEncode(loginfo.Message)
-            Dim strxml As String = myHttp.QuickGetStr(html)
+            Dim strxml As String = myHttp.QuickGetStr(url)
             Dim result As InfoList.ResultInfo = ReadResutl(strxml)
             If result.Result Then
                 Dim xml As New Chilkat.Xml
@@ -282,19 +282,17 @@ Public Class LandaliaFunction
     End Function
 
     Public Shared Function GetRegionNameByRegionCode(ByVal region As String) As String
-        Dim reg As String = "Quebec111"
-
-        Return reg
+        Return "Quebec111"
     End Function
 #End Region
 
 #Region "Login"
     Private Shared Sub ProcessLogin(ByVal strxml As String, ByVal username As String, ByVal password As String, ByVal facebook As Boolean)
-        Dim buser As New Chilkat.Xml
-        buser.LoadXml(strxml)
+        Dim xml As New Chilkat.Xml
+        xml.LoadXml(strxml)
 
         Dim [lib] As New General
-        Dim xmluser As Chilkat.Xml = buser.GetChildWithTag("user")
+        Dim xmluser As Chilkat.Xml = xml.GetChildWithTag("user")
         SharedValue.UserID = xmluser.GetChildContent("UserID")
         SharedValue.Password = password
         SharedValue.DisplayName = xmluser.GetChildContent("FirstName") & " " & xmluser.GetChildContent("LastName")
@@ -357,13 +355,13 @@ Public Class LandaliaFunction
             Dim httpcall As New Http
             httpcall.UnlockComponent(UnlockCode.GetHTTPUnlockCode())
 
-            Dim html As String = BridgeSSLURL & String.Format("?type={0}&userid={1}&apikey={2}&question={3}&method={4}", _
+            Dim url As String = BridgeSSLURL & String.Format("?type={0}&userid={1}&apikey={2}&question={3}&method={4}", _
                                  feedbackinfo.Type, feedbackinfo.UserID, APIKEYBridge, httpcall.UrlEncode(feedbackinfo.Question), "addfeedback")
 
             Dim myHttp As New Http
             myHttp.UnlockComponent(UnlockCode.GetHTTPUnlockCode())
 
-            Dim strxml As String = myHttp.QuickGetStr(html)
+            Dim strxml As String = myHttp.QuickGetStr(url)
             Dim result As InfoList.ResultInfo = ReadResutl(strxml)
             If result.Result Then
                 added = True
@@ -388,13 +386,13 @@ Public Class LandaliaFunction
 
             Dim myHttp As New Http
             myHttp.UnlockComponent(UnlockCode.GetHTTPUnlockCode())
-            Dim html As String = BridgeSSLURL & String.Format("?tokenid={0}&userid={1}&apikey={2}&title={3}&method={4}" & _
+            Dim url As String = BridgeSSLURL & String.Format("?tokenid={0}&userid={1}&apikey={2}&title={3}&method={4}" & _
               "&description={5}&keywords={6}", video.TokenID.ToString, userid, APIKEYBridge, myHttp.UrlEncode(video.Title), "updatevideo", myHttp.UrlEncode(video.Description), myHttp.UrlEncode(video.Keywords))
 
             Dim httpcall As New Http
             httpcall.UnlockComponent(UnlockCode.GetHTTPUnlockCode())
 
-            Dim strxml As String = httpcall.QuickGetStr(html)
+            Dim strxml As String = httpcall.QuickGetStr(url)
             Dim result As InfoList.ResultInfo = LandaliaFunction.ReadResutl(strxml)
             If result.Result Then
                 updated = True
@@ -414,11 +412,11 @@ Public Class LandaliaFunction
         Try
             Dim myHttp As New Http
             myHttp.UnlockComponent(UnlockCode.GetHTTPUnlockCode())
-            Dim html As String = BridgeSSLURL & String.Format("?tokenid={0}&userid={1}&apikey={2}&method={3}", video.TokenID.ToString, userid, APIKEYBridge, "deletevideo")
+            Dim url As String = BridgeSSLURL & String.Format("?tokenid={0}&userid={1}&apikey={2}&method={3}", video.TokenID.ToString, userid, APIKEYBridge, "deletevideo")
 
             Dim httpcall As New Http
             httpcall.UnlockComponent(UnlockCode.GetHTTPUnlockCode())
-            Dim strxml As String = httpcall.QuickGetStr(html)
+            Dim strxml As String = httpcall.QuickGetStr(url)
             Dim result As InfoList.ResultInfo = LandaliaFunction.ReadResutl(strxml)
 
             If result.Result Then

@@ -279,8 +279,7 @@ Public Class List
             ' To give another country regions, add a Case with its code exactly as written in
             ' Coutries, plus a builder like CanadaRegion.
             Case "CA"
-                info = CanadaRegion()
-                Return info
+                Return CanadaRegion()
         End Select
         ' Reached only when no Case matched. The result is a new, empty list that the caller may
         ' fill or modify.

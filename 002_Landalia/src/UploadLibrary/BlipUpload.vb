@@ -43,10 +43,10 @@ Public Class BlipUpload
                     If Library.SharedValue.UserCancel Then
                         videoinfo.UploadSuccess = False
                         uploadObj.AbortUpload()
-                        Landalia.Library.SharedValue.VideoStatus = 1
+                        Landalia.Library.SharedValue.VideoStatus = FTPStatus.TransfertComplete
                         Exit Function
                     End If
-                    progressbar.Value = CInt(uploadObj.PercentUploaded)
+                    progressbar.Value = uploadObj.PercentUploaded
                     uploadObj.SleepMs(100)
                     My.Application.DoEvents()
                 End While
@@ -69,7 +69,7 @@ Public Class BlipUpload
             End Try
             If Retry = 5 Then Exit While
         End While
-        Landalia.Library.SharedValue.VideoStatus = 1
+        Landalia.Library.SharedValue.VideoStatus = FTPStatus.TransfertComplete
         Return Upsuccess
     End Function
    

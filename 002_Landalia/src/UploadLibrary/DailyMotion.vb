@@ -118,7 +118,7 @@ Public Class DailyMotion
                         Exit Function
                     End If
 
-                    progress.Value = CInt(upload.PercentUploaded)
+                    progress.Value = upload.PercentUploaded
                     upload.SleepMs(100)
                     My.Application.DoEvents()
                 End While
@@ -138,7 +138,7 @@ Public Class DailyMotion
             If Retry = 5 Then Exit While
         End While
 
-        Landalia.Library.SharedValue.VideoStatus = 1
+        Landalia.Library.SharedValue.VideoStatus = FTPStatus.TransfertComplete
         Return Upsuccess
     End Function
     Public Function GetDailyMotionValidationURL(ByVal response As String) As String

@@ -74,7 +74,7 @@ Public Class DotnetnukeUpload
                         upload.AbortUpload()
                         Exit Try
                     End If
-                    progress.Value = CInt(upload.PercentUploaded)
+                    progress.Value = upload.PercentUploaded
                     upload.SleepMs(100)
                     My.Application.DoEvents()
                 End While
@@ -95,7 +95,7 @@ Public Class DotnetnukeUpload
         Catch ex As Exception
             Library.General.LogError(ex.ToString(), Library.General.LogFrom.LandaliaLibrary)
         End Try
-        Library.SharedValue.VideoStatus = 1
+        Library.SharedValue.VideoStatus = FTPStatus.TransfertComplete
         Return Upsuccess
     End Function
 

@@ -43,7 +43,7 @@ Public Class FaceBookUpload
         Catch ex As Exception
             Library.General.LogError(ex.ToString(), Library.General.LogFrom.LandaliaLibrary)
         End Try
-        Library.SharedValue.VideoStatus = 1
+        Library.SharedValue.VideoStatus = FTPStatus.TransfertComplete
         Return UploadResult
     End Function
 

@@ -38,10 +38,7 @@ Public Class LandaliaServerUpload
     End Function
 
     Public Function SendToArchiveServer(ByVal VideoInfo As InfoList.VideoInfo, ByVal progress As ProgressBar) As Boolean
-        Dim result As Boolean = False
-        Dim _setting As New Software.Settings
-        result = UploadToArchiveServer(VideoInfo, progress)
-        Return result
+        Return UploadToArchiveServer(VideoInfo, progress)
     End Function
 
     Private Function Authorize(ByVal username As String, ByVal password As String, ByVal facebook As Boolean) As Boolean
@@ -89,71 +86,70 @@ Public Class LandaliaServerUpload
                 End While
             End If
 
-            Dim http As New Chilkat.Upload()
+            Dim upload As New Chilkat.Upload()
 
 
-            Dim retval As String
+            Dim query As String
             Dim success As Boolean = False
             Dim httpClient As New Chilkat.Http()
             Dim _share As New SharedValue
             Dim title As String = videoinfo.VideoTitle.Replace(" ", "-")
             If SharedValue.UserID = -1 Then
-                retval = "?username=anonymous&title=" + videoinfo.VideoTitle.Replace(" ", "|") + "&description=" + videoinfo.VideoDescription.Replace(" ", "|") + "&keywords=" + videoinfo.VideoKeywords.Replace(" ", "|") + "&vtitask=" + CStr(3) + "&tokenid=" + authCode + "&upload=true&apikey=" + APIKey + "&vtiid=" + videoinfo.VideoGuidID
+                query = "?username=anonymous&title=" + videoinfo.VideoTitle.Replace(" ", "|") + "&description=" + videoinfo.VideoDescription.Replace(" ", "|") + "&keywords=" + videoinfo.VideoKeywords.Replace(" ", "|") + "&vtitask=" + CStr(3) + "&tokenid=" + authCode + "&upload=true&apikey=" + APIKey + "&vtiid=" + videoinfo.VideoGuidID
             Else
                 Dim setting As New Software.Settings
                 Dim uinfo As InfoList.UserInfo = setting.GetUser()
-                retval = "?username=" + uinfo.LandaliaUserName + "&title=" + videoinfo.VideoTitle.Replace(" ", "|") + "&description=" + videoinfo.VideoDescription.Replace(" ", "|") + "&keywords=" + videoinfo.VideoKeywords.Replace(" ", "|") + "&vtitask=" + CStr(3) + "&tokenid=" + authCode + "&upload=true&apikey=" + APIKey + "&vtiid=" + videoinfo.VideoGuidID
+                query = "?username=" + uinfo.LandaliaUserName + "&title=" + videoinfo.VideoTitle.Replace(" ", "|") + "&description=" + videoinfo.VideoDescription.Replace(" ", "|") + "&keywords=" + videoinfo.VideoKeywords.Replace(" ", "|") + "&vtitask=" + CStr(3) + "&tokenid=" + authCode + "&upload=true&apikey=" + APIKey + "&vtiid=" + videoinfo.VideoGuidID
             End If
 
-            http.Ssl = False
-            http.Hostname = "landalia.example"
-            http.Path = "/DesktopModules/myvarchive/receiveUpload.aspx" + retval
-            http.AddFileReference(title, videoinfo.OutputVideoPath + videoinfo.OutputVideoName)
+            upload.Ssl = False
+            upload.Hostname = "landalia.example"
+            upload.Path = "/DesktopModules/myvarchive/receiveUpload.aspx" + query
+            upload.AddFileReference(title, videoinfo.OutputVideoPath + videoinfo.OutputVideoName)
 
-            success = http.BeginUpload()
-            While http.UploadInProgress
+            success = upload.BeginUpload()
+            While upload.UploadInProgress
 
                 If SharedValue.UserCancel = True Then
                     videoinfo.UploadSuccess = False
-                    http.AbortUpload()
+                    upload.AbortUpload()
                     Exit Function
                 End If
 
-                progress.Value = CInt(http.PercentUploaded)
-                http.SleepMs(100)
+                progress.Value = upload.PercentUploaded
+                upload.SleepMs(100)
                 My.Application.DoEvents()
             End While
 
-            Me.UploadResult = http.UploadSuccess
+            Me.UploadResult = upload.UploadSuccess
 
-            UploadSuccess = http.UploadSuccess
+            UploadSuccess = upload.UploadSuccess
             videoinfo.UploadSuccess = UploadSuccess
             If cont = 10 Then
                 Exit While
             End If
         End While
-        SharedValue.VideoStatus = 1
+        SharedValue.VideoStatus = FTPStatus.TransfertComplete
         Return UploadSuccess
     End Function
 
     Public Function UploadThumbToArchiveServer(ByVal videoinfo As InfoList.VideoInfo) As Boolean
         Dim UploadThumb As New Chilkat.Upload()
-        Dim result As Boolean = False
         Dim str As String
         Dim http As New Chilkat.Http()
         Dim sh As New SharedValue
 
         Dim title As String = videoinfo.VideoTitle
-        Dim retval As String
+        Dim query As String
         If SharedValue.UserID = -1 Then
-            retval = "username=anonymous&title=" + http.UrlEncode(videoinfo.VideoTitle) + "&description=" + http.UrlEncode(videoinfo.VideoDescription) + "&keywords=" + http.UrlEncode(videoinfo.VideoKeywords) + "&vtitask=" + CStr(3) + "&tokenid=" + http.UrlEncode(authCode) + "&upload=true&apikey=" + APIKey + "&vtiid=" + videoinfo.VideoGuidID
+            query = "username=anonymous&title=" + http.UrlEncode(videoinfo.VideoTitle) + "&description=" + http.UrlEncode(videoinfo.VideoDescription) + "&keywords=" + http.UrlEncode(videoinfo.VideoKeywords) + "&vtitask=" + CStr(3) + "&tokenid=" + http.UrlEncode(authCode) + "&upload=true&apikey=" + APIKey + "&vtiid=" + videoinfo.VideoGuidID
         Else
-            retval = "username=" + http.UrlEncode(videoinfo.UserName) + "&title=" + http.UrlEncode(videoinfo.VideoTitle) + "&description=" + http.UrlEncode(videoinfo.VideoDescription) + "&keywords=" + http.UrlEncode(videoinfo.VideoKeywords) + "&vtitask=" + CStr(3) + "&tokenid=" + http.UrlEncode(authCode) + "&upload=true&apikey=" + APIKey + "&vtiid=" + videoinfo.VideoGuidID
+            query = "username=" + http.UrlEncode(videoinfo.UserName) + "&title=" + http.UrlEncode(videoinfo.VideoTitle) + "&description=" + http.UrlEncode(videoinfo.VideoDescription) + "&keywords=" + http.UrlEncode(videoinfo.VideoKeywords) + "&vtitask=" + CStr(3) + "&tokenid=" + http.UrlEncode(authCode) + "&upload=true&apikey=" + APIKey + "&vtiid=" + videoinfo.VideoGuidID
         End If
 
         UploadThumb.Ssl = False
         UploadThumb.Hostname = "landalia.example"
-        UploadThumb.Path = "/DesktopModules/myvarchive/receiveUpload.aspx" + "?" + retval
+        UploadThumb.Path = "/DesktopModules/myvarchive/receiveUpload.aspx" + "?" + query
 
         Dim setting As New Software.Settings
         str = setting.GetConfigPath() + "thumb.jpg"
@@ -166,9 +162,7 @@ Public Class LandaliaServerUpload
             UploadThumb.AddFileReference(title.Replace(" ", ""), str)
         End If
 
-        Dim success As Boolean = UploadThumb.BlockingUpload()
-        result = success
-        Return result
+        Return UploadThumb.BlockingUpload()
     End Function
 
 End Class

@@ -68,10 +68,9 @@ Public Class TwitterUpdate
             While http.UrlDecode(title) <> title
                 title = http.UrlDecode(title)
             End While
-            Dim status As String = title & " " & videolog.VideoURL
 
             Dim parameters As New Dictionary(Of String, String)
-            parameters("status") = status
+            parameters("status") = title & " " & videolog.VideoURL
             Dim body As String = OAuth.Send(APIHost, "/1.1/statuses/update.json", True, parameters, ConsumerKey, ConsumerSecret, serverinfo.UserName, serverinfo.Password)
             If body <> Nothing AndAlso body.Contains("""id_str""") Then result = True
         Catch ex As Exception

@@ -3,7 +3,7 @@ Namespace UploadLibrary
 Public Class ViddlerUpload
     Public UploadResult As Boolean = False
     Private authCode As String
-    Private uploadurl As String
+    Private uploadhost As String
     Private path As String
     Private _timeout As Integer = 3600000
     Private parameters As Dictionary(Of String, Object)
@@ -70,10 +70,10 @@ Public Class ViddlerUpload
             Dim xmlResult As New Chilkat.Xml()
             Dim url As String = GetPrepareUploadURL()
             xmlResult = http.HttpGet(url)
-            Me.uploadurl = xmlResult.GetChildContent("endpoint").Replace("https://", "").Replace("http://", "").Split("/"c)(0)
-            Me.path = xmlResult.GetChildContent("endpoint").Replace("https://", "").Replace("http://", "").Replace(Me.uploadurl, "")
+            Me.uploadhost = xmlResult.GetChildContent("endpoint").Replace("https://", "").Replace("http://", "").Split("/"c)(0)
+            Me.path = xmlResult.GetChildContent("endpoint").Replace("https://", "").Replace("http://", "").Replace(Me.uploadhost, "")
             Me.token = xmlResult.GetChildContent("token")
-            If uploadurl <> Nothing Then
+            If uploadhost <> Nothing Then
                 result = True
             End If
         Catch ex As Exception
@@ -111,7 +111,7 @@ Public Class ViddlerUpload
                 videoinfo.VideoDescription = http.UrlDecode(videoinfo.VideoDescription + WaterMark)
                 Dim UploadChilkat As New Chilkat.Upload
                 UploadChilkat.IdleTimeoutMs = 3600000
-                UploadChilkat.Hostname = Me.uploadurl
+                UploadChilkat.Hostname = Me.uploadhost
                 UploadChilkat.Path = String.Format(Me.path + "?key={0}&sessionid={1}&title={2}&tags={3}&description={4}&make_public=0&uploadtoken={5}", APIkey, authCode, http.UrlEncode(videoinfo.VideoTitle), http.UrlEncode(videoinfo.VideoKeywords), http.UrlEncode(videoinfo.VideoDescription), token)
                 UploadChilkat.AddFileReference("file", videoinfo.OutputVideoPath + videoinfo.OutputVideoName)
 
@@ -124,7 +124,7 @@ Public Class ViddlerUpload
                         Exit Function
                     End If
 
-                    progress.Value = CInt(UploadChilkat.PercentUploaded)
+                    progress.Value = UploadChilkat.PercentUploaded
                     UploadChilkat.SleepMs(100)
                     My.Application.DoEvents()
                 End While
@@ -144,7 +144,7 @@ Public Class ViddlerUpload
                 Exit While
             End If
         End While
-        Library.SharedValue.VideoStatus = 1
+        Library.SharedValue.VideoStatus = FTPStatus.TransfertComplete
         Return UploadSuccess
     End Function
 

@@ -111,7 +111,7 @@ Public Class VimeoUpload
                         uploadObj.AbortUpload()
                         Exit Try
                     End If
-                    progress.Value = CInt(uploadObj.PercentUploaded)
+                    progress.Value = uploadObj.PercentUploaded
                     uploadObj.SleepMs(100)
                     My.Application.DoEvents()
                 End While
@@ -147,7 +147,7 @@ Public Class VimeoUpload
             Upsuccess = False
             Landalia.Library.General.LogError(ex.ToString, Library.General.LogFrom.LandaliaLibrary)
         End Try
-        Landalia.Library.SharedValue.VideoStatus = 1
+        Landalia.Library.SharedValue.VideoStatus = FTPStatus.TransfertComplete
         Return Upsuccess
     End Function
 

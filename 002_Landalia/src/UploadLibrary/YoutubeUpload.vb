@@ -94,7 +94,7 @@ Public Class YoutubeUpload
                         upload.AbortUpload()
                         Exit Try
                     End If
-                    UIProgressBar.Value = CInt(upload.PercentUploaded)
+                    UIProgressBar.Value = upload.PercentUploaded
                     upload.SleepMs(100)
                     My.Application.DoEvents()
                 End While
@@ -115,7 +115,7 @@ Public Class YoutubeUpload
             Landalia.Library.General.LogError(ex.ToString, Library.General.LogFrom.LandaliaLibrary)
         End Try
         IO.File.Delete(entrypath)
-        Landalia.Library.SharedValue.VideoStatus = 1
+        Landalia.Library.SharedValue.VideoStatus = FTPStatus.TransfertComplete
         Return Upsuccess
     End Function
 

@@ -33,12 +33,9 @@ Namespace Library.InfoList
                 Return _AuthentificationURL
             End Get
             Set(ByVal Value As String)
-                ' value here and the Value parameter are the same name, because VB identifiers
-                ' ignore case.
                 _AuthentificationURL = value
             End Set
         End Property
-        '_ModuleID
         Public Property ModuleID() As Integer
             Get
                 Return _ModuleID

@@ -19,16 +19,14 @@ Namespace Library.InfoList
 
         End Sub
         ''' <summary>
-        ''' This overload leaves ServerGuid as Guid.Empty. It assigns through the properties, which
-        ''' only store the value, so it matches assigning the fields.
+        ''' This overload leaves ServerGuid as Guid.Empty.
         ''' </summary>
         Public Sub New(ByVal servername_ As String, ByVal servertype_ As Int32)
             Me.ServerName = servername_
             Me.ServerType = servertype_
         End Sub
         ''' <summary>
-        ''' This overload leaves ServerType at 0. It writes the fields directly, which has the same
-        ''' effect as the property setters.
+        ''' This overload leaves ServerType at 0.
         ''' </summary>
         Public Sub New(ByVal servername As String, ByVal serverguid As Guid)
             Me._servername = servername
@@ -44,10 +42,6 @@ Namespace Library.InfoList
             End Set
         End Property
 
-        ''' <summary>
-        ''' Date and DateTime are the same type, so the Date backing field and DateTime property
-        ''' match.
-        ''' </summary>
         Public Property ModDate() As DateTime
             Get
                 Return Me._moddate
@@ -132,24 +126,20 @@ Namespace Library.InfoList
             End Set
         End Property
     End Class
-    ''' <summary>
-    ''' The property is spelled UdapteEvent, while UpdateFileListInfo uses UpdateEvent. Code that
-    ''' binds by member name must use each spelling as it stands.
-    ''' </summary>
     Public Class UpdateEventInfo
         Private _filename As String
         Private _filepath As String
-        Private _udapteevent As String
+        Private _updateevent As String
         Public Sub New()
             MyBase.New()
         End Sub
 
-        Public Property UdapteEvent() As String
+        Public Property UpdateEvent() As String
             Get
-                Return Me._udapteevent
+                Return Me._updateevent
             End Get
             Set(ByVal value As String)
-                Me._udapteevent = value
+                Me._updateevent = value
             End Set
         End Property
         Public Property FilePath() As String
@@ -231,7 +221,7 @@ Namespace Library.InfoList
         Private _AccountExpirationDate As Date
         Private _BillingPostalCode As String
         Private _BillingEmailAddress As String
-        Private _BiilingStreet As String
+        Private _BillingStreet As String
         Private _BillingCity As String
         Private _BillingProvince As String
         Private _BillingCountry As String
@@ -351,16 +341,12 @@ Namespace Library.InfoList
                 Me._BillingEmailAddress = value
             End Set
         End Property
-        ''' <summary>
-        ''' The property name BiilingStreet is part of the public surface. Renaming it breaks every
-        ''' caller and any binding by name.
-        ''' </summary>
-        Public Property BiilingStreet() As String
+        Public Property BillingStreet() As String
             Get
-                Return Me._BiilingStreet
+                Return Me._BillingStreet
             End Get
             Set(ByVal value As String)
-                Me._BiilingStreet = value
+                Me._BillingStreet = value
             End Set
         End Property
         Public Property BillingCity() As String
@@ -407,16 +393,12 @@ Namespace Library.InfoList
     End Class
     Public Class CountryInfo
         Private _country As String
-        Private _region As String
+        Private _countrycode As String
         Public Sub New()
 
         End Sub
-        ''' <summary>
-        ''' The code argument is stored in _region and read back through CountryCode; the country
-        ''' name comes first.
-        ''' </summary>
         Public Sub New(ByVal country As String, ByVal code As String)
-            Me._region = code
+            Me._countrycode = code
             Me._country = country
         End Sub
         Public Property Country() As String
@@ -429,10 +411,10 @@ Namespace Library.InfoList
         End Property
         Public Property CountryCode() As String
             Get
-                Return Me._region
+                Return Me._countrycode
             End Get
             Set(ByVal value As String)
-                Me._region = value
+                Me._countrycode = value
             End Set
         End Property
     End Class
@@ -648,7 +630,7 @@ Namespace Library.InfoList
         Private _framerate As String
         Private _videostart As Int32
         Private _videoend As Int32
-        Private _videobittate As Int32
+        Private _videobitrate As Int32
         Private _videoformat As String
         Private _videoembedcode As String
         Private _errormessage As String
@@ -711,10 +693,10 @@ Namespace Library.InfoList
         End Property
         Public Property VideoBitRate() As Int32
             Get
-                Return Me._videobittate
+                Return Me._videobitrate
             End Get
             Set(ByVal value As Int32)
-                Me._videobittate = value
+                Me._videobitrate = value
             End Set
         End Property
         Public Property VideoStart() As Int32
@@ -2125,9 +2107,6 @@ Namespace Library.InfoList
                 Me._key = value
             End Set
         End Property
-        ''' <summary>
-        ''' Backed by _date; the property name and the field name differ.
-        ''' </summary>
         Public Property DateAdded() As DateTime
             Get
                 Return Me._date
