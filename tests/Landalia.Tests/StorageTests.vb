@@ -66,7 +66,7 @@ Public Class StorageTests
 
     <Fact>
     Public Sub BridgeReplyIsRead()
-        Dim result As InfoList.ResultInfo = LandaliaFunction.ReadResutl(
+        Dim result As InfoList.ResultInfo = LandaliaFunction.ReadResult(
             "<bridge><result><code>1001</code><message>104</message><completed>False</completed></result></bridge>")
         Assert.Equal(1001, result.Code)
         Assert.Equal("104", result.Message)

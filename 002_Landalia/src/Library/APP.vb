@@ -11,7 +11,7 @@ Public Class APP
             myHttp.UnlockComponent(UnlockCode.GetHTTPUnlockCode())
             Dim url As String = LandaliaFunction.BridgeSSLURL & String.Format("?apikey={0}&method={1}&domainname={2}", LandaliaFunction.APIKEYBridge, "getapplistbydomainname", myHttp.UrlEncode(domainname))
             Dim strxml As String = myHttp.QuickGetStr(url)
-            Dim result As InfoList.ResultInfo = LandaliaFunction.ReadResutl(strxml)
+            Dim result As InfoList.ResultInfo = LandaliaFunction.ReadResult(strxml)
             If result.Result Then
                 Dim xml As New Chilkat.Xml
                 xml.LoadXml(strxml)
@@ -36,7 +36,7 @@ Public Class APP
             myHttp.UnlockComponent(UnlockCode.GetHTTPUnlockCode())
             Dim url As String = LandaliaFunction.BridgeSSLURL & String.Format("?apikey={0}&method={1}&appid={2}", LandaliaFunction.APIKEYBridge, "getapppublic", appid.ToString)
             Dim strxml As String = myHttp.QuickGetStr(url)
-            Dim result As InfoList.ResultInfo = LandaliaFunction.ReadResutl(strxml)
+            Dim result As InfoList.ResultInfo = LandaliaFunction.ReadResult(strxml)
             If result.Result Then
                 Dim xml As New Chilkat.Xml
                 xml.LoadXml(strxml)

@@ -33,7 +33,7 @@ Public Class LandaliaFunction
     Public Shared ReadOnly BridgeSSLURL As String = "https://bridge.example/DesktopModules/myvarchive/bridge.aspx"
     Public Shared ReadOnly APIKEYBridge As String = "YOUR_BRIDGE_API_KEY"
 
-    Public Shared Function ReadResutl(ByVal text As String) As InfoList.ResultInfo
+    Public Shared Function ReadResult(ByVal text As String) As InfoList.ResultInfo
         Dim resultInfo As New InfoList.ResultInfo
 
         Dim xml As New Chilkat.Xml
@@ -75,7 +75,7 @@ Public Class LandaliaFunction
 
             Dim strurl As String = BridgeSSLURL & String.Format("?apikey={0}&userid={1}&method={2}&toemail={3}&subject={4}&emailbody={5}&videoid={6}&username={7}", APIKEYBridge, SharedValue.UserID, "emailvideo", ToEmail, Subject, Body, VideoID, user.LandaliaUserName)
             Dim strxml As String = myHttp.QuickGetStr(strurl)
-            Dim result As InfoList.ResultInfo = LandaliaFunction.ReadResutl(strxml)
+            Dim result As InfoList.ResultInfo = LandaliaFunction.ReadResult(strxml)
             sentemail = result.Result
         Catch ex As Exception
             Library.General.LogError(ex.ToString(), General.LogFrom.LandaliaLibrary)
@@ -102,7 +102,7 @@ Public Class LandaliaFunction
 
             Dim url As String = BridgeSSLURL & String.Format("?apikey={0}&userid={1}&method={2}&vtiid={3}&VideoTitle={4}&VideoDescription={5}&status={6}", APIKEYBridge, info.UserID, "notification", info.VideoGuidID, info.Title, info.Description, videoinfo.Status)
             Dim strxml As String = myHttp.QuickGetStr(url)
-            Dim result As InfoList.ResultInfo = ReadResutl(strxml)
+            Dim result As InfoList.ResultInfo = ReadResult(strxml)
             If result.Result Then
 
                 Dim xml As New Chilkat.Xml
@@ -174,7 +174,7 @@ Public Class LandaliaFunction
             "&VideoTitle=" & loginfo.VideoTitle & "&DateSent=" & loginfo.DateSent & "&VideoURL=" & myHttp.UrlEncode(loginfo.VideoURL) & "&type=" & loginfo.Type & _
             "&status=" & loginfo.Status & "&message=" & myHttp.UrlEncode(loginfo.Message)
             Dim strxml As String = myHttp.QuickGetStr(url)
-            Dim result As InfoList.ResultInfo = ReadResutl(strxml)
+            Dim result As InfoList.ResultInfo = ReadResult(strxml)
             If result.Result Then
                 Dim xml As New Chilkat.Xml
                 xml.LoadXml(strxml)
@@ -190,7 +190,7 @@ Public Class LandaliaFunction
 
 
     Public Shared Function GetCountry() As List(Of InfoList.CountryInfo)
-        Return List.Coutries
+        Return List.Countries
     End Function
 
 
@@ -234,7 +234,7 @@ Public Class LandaliaFunction
         "&username=" & SharedValue.LandaliaUserName & "&passwd=" & SharedValue.Password & "&method=myvideo&userid=" & SharedValue.UserID
 
         Dim strxml As String = httpcall.QuickGetStr(url)
-        Dim resultinfo As InfoList.ResultInfo = ReadResutl(strxml)
+        Dim resultinfo As InfoList.ResultInfo = ReadResult(strxml)
 
         If resultinfo.Result Then
 
@@ -270,7 +270,7 @@ Public Class LandaliaFunction
     Public Shared Function GetCountryNameByCountryCode(ByVal countrycode As String) As String
         Dim c As String = ""
         Try
-            For Each country As Library.InfoList.CountryInfo In List.Coutries()
+            For Each country As Library.InfoList.CountryInfo In List.Countries()
                 If country.CountryCode = countrycode Then
                     c = country.Country
                     Exit For
@@ -319,7 +319,7 @@ Public Class LandaliaFunction
             myHttp.UnlockComponent(UnlockCode.GetHTTPUnlockCode())
 
             Dim html As String = myHttp.QuickGetStr(url)
-            Dim result As InfoList.ResultInfo = ReadResutl(html)
+            Dim result As InfoList.ResultInfo = ReadResult(html)
             If result.Result Then
                 Try
                     ProcessLogin(html, username, password, facebook)
@@ -362,7 +362,7 @@ Public Class LandaliaFunction
             myHttp.UnlockComponent(UnlockCode.GetHTTPUnlockCode())
 
             Dim strxml As String = myHttp.QuickGetStr(url)
-            Dim result As InfoList.ResultInfo = ReadResutl(strxml)
+            Dim result As InfoList.ResultInfo = ReadResult(strxml)
             If result.Result Then
                 added = True
             End If
@@ -393,7 +393,7 @@ Public Class LandaliaFunction
             httpcall.UnlockComponent(UnlockCode.GetHTTPUnlockCode())
 
             Dim strxml As String = httpcall.QuickGetStr(url)
-            Dim result As InfoList.ResultInfo = LandaliaFunction.ReadResutl(strxml)
+            Dim result As InfoList.ResultInfo = LandaliaFunction.ReadResult(strxml)
             If result.Result Then
                 updated = True
             End If
@@ -417,7 +417,7 @@ Public Class LandaliaFunction
             Dim httpcall As New Http
             httpcall.UnlockComponent(UnlockCode.GetHTTPUnlockCode())
             Dim strxml As String = httpcall.QuickGetStr(url)
-            Dim result As InfoList.ResultInfo = LandaliaFunction.ReadResutl(strxml)
+            Dim result As InfoList.ResultInfo = LandaliaFunction.ReadResult(strxml)
 
             If result.Result Then
                 deleted = True
@@ -455,7 +455,7 @@ Public Class LandaliaFunction
             myHttp.UnlockComponent(UnlockCode.GetHTTPUnlockCode())
 
             Dim html As String = myHttp.QuickGetStr(url)
-            Dim result As InfoList.ResultInfo = ReadResutl(html)
+            Dim result As InfoList.ResultInfo = ReadResult(html)
             If result.Result Then
                 Dim xml As New Chilkat.Xml
                 xml.LoadXml(html)
@@ -482,7 +482,7 @@ Public Class LandaliaFunction
             myHttp.UnlockComponent(UnlockCode.GetHTTPUnlockCode())
 
             Dim html As String = myHttp.QuickGetStr(url)
-            Dim result As InfoList.ResultInfo = ReadResutl(html)
+            Dim result As InfoList.ResultInfo = ReadResult(html)
             If result.Result Then
                 If password = Nothing Then
                     Dim settings As New Software.Settings()

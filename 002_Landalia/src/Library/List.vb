@@ -13,7 +13,7 @@ Public Class List
     ''' Returns a new list of 238 name/code pairs on every call. A caller can sort, filter or bind
     ''' it without affecting other callers, but each call rebuilds the whole list.
     ''' </summary>
-    Public Shared Function Coutries() As List(Of InfoList.CountryInfo)
+    Public Shared Function Countries() As List(Of InfoList.CountryInfo)
         ' No sorting happens later, so the order of the Add calls below is the order callers
         ' receive.
         Dim info As New List(Of InfoList.CountryInfo)
@@ -265,7 +265,7 @@ Public Class List
         Return info
     End Function
     ''' <summary>
-    ''' Returns the regions for a country code from Coutries. Only "CA" has a region table. Any
+    ''' Returns the regions for a country code from Countries. Only "CA" has a region table. Any
     ''' other code, an unknown code, an empty string or Nothing returns an empty list, never
     ''' Nothing, so callers can bind the result without a null check.
     ''' </summary>
@@ -277,7 +277,7 @@ Public Class List
         ' compares as an empty string, so it also falls through without an exception.
         Select Case CountryCode
             ' To give another country regions, add a Case with its code exactly as written in
-            ' Coutries, plus a builder like CanadaRegion.
+            ' Countries, plus a builder like CanadaRegion.
             Case "CA"
                 Return CanadaRegion()
         End Select
@@ -292,7 +292,7 @@ Public Class List
     Private Shared Function CanadaRegion() As List(Of InfoList.RegionInfo)
         Dim info As New List(Of InfoList.RegionInfo)
         ' Region codes are only unique within one country. "NL", "PE", "SK" and "YT" here are also
-        ' country codes in Coutries, for a different place. Store and compare a region code
+        ' country codes in Countries, for a different place. Store and compare a region code
         ' together with its country code, never by itself.
         info.Add(New InfoList.RegionInfo("Alberta", "AB"))
         info.Add(New InfoList.RegionInfo("British Columbia", "BC"))
